@@ -1,0 +1,16 @@
+using log4net;
+namespace TeldaLor.BLE_PcLink.Meter.Record
+{
+    /// <summary>
+    /// Common base type returned by GetRecord.
+    /// </summary>
+    public abstract class AbstractRecord
+    {
+        /// <summary>
+        /// Constructor for record class.
+        /// </summary>
+        public AbstractRecord()
+        {
+        }
+    }
+}

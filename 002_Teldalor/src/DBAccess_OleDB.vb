@@ -1,0 +1,125 @@
+Imports System
+Imports System.Data.OleDb
+''' <summary>
+''' Wraps a single OleDbConnection that is shared through a Shared field. The first instance creates
+''' it, and later instances reuse it until ClearConnect is called.
+''' </summary>
+Public Class DBAccess_OleDB
+    Private conn As OleDbConnection
+    Private connStr As String
+	Public Sub New(ByVal OleDbExpressDbName As String)
+		' When a shared connection already exists, OleDbExpressDbName is ignored, so every
+		' instance talks to the database opened first.
+		If (defaultinstinct Is Nothing) = False Then
+			Me.conn = defaultinstinct
+			Return
+		End If
+        Try
+            connStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + OleDbExpressDbName + ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
+            conn = New OleDbConnection(connStr)
+			defaultinstinct=Me.conn
+			iInstinct=iInstinct+1
+        Catch ex As Exception
+            MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
+        End Try
+    End Sub
+
+    Public Function GetDataTable(ByVal SQL As String) As DataTable
+        Try
+            Dim dt As New DataTable
+            Dim cmd As OleDbDataAdapter = New OleDbDataAdapter(SQL, conn)
+			
+            dt.Clear()
+            cmd.Fill(dt)
+            Return dt
+        Catch ex As Exception
+            MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
+            Return Nothing
+        End Try
+    End Function
+	
+	
+    ''' <summary>
+    ''' The count comes back boxed as Object. A failed command still yields 0, after a message box.
+    ''' </summary>
+    Public Function ExecuteCmd(ByVal SQL As String) As Object
+        Return ExecuteCmd(SQL, Nothing)
+    End Function
+	
+	
+    Public Function ExecuteCmd(ByVal SQL As String, parameters As OleDbParameterCollection) As Integer
+        Try
+            ' The connection is opened on first use and left open. Nothing in this class ever
+            ' closes it.
+            If conn.State <> ConnectionState.Open Then conn.Open()
+						
+            Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
+            If parameters IsNot Nothing Then
+                cmd.Parameters.Clear()
+                For Each parameter As OleDbParameter In parameters
+					cmd.Parameters.AddWithValue(parameter.ParameterName, parameter.Value)
+                Next
+			End If
+            Dim iCount As Integer = cmd.ExecuteNonQuery()
+            Return iCount
+        Catch ex As Exception
+            MsgBox("OleDB" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
+            Return 0
+        End Try
+    End Function
+	
+    Public Function ExecuteCmdPar(ByVal SQL As String) As Object
+        Return ExecuteCmdPar(SQL, Nothing)
+    End Function
+	Private Shared defaultinstinct As OleDbConnection
+	Private Shared iInstinct As Integer=0
+    Public Function ExecuteCmdPar(ByVal SQL As String, parameters As OleDbParameterCollection) As OleDbDataReader
+        Try
+            If conn.State <> ConnectionState.Open Then conn.Open()
+			
+            Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
+            If parameters IsNot Nothing Then
+                cmd.Parameters.Clear()
+                For Each parameter As OleDbParameter In parameters
+					cmd.Parameters.AddWithValue(parameter.ParameterName, parameter.Value)
+                Next
+			End If
+			
+			' The open reader keeps the shared connection busy, so the caller must close it before
+			' another command runs.
+			Dim reader As OleDbDataReader = cmd.ExecuteReader()
+			
+
+            Return reader
+			
+        Catch ex As Exception
+            MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
+            Return Nothing
+        End Try
+    End Function
+
+    Public Function ExecuteScalar(ByVal SQL As String) As String
+        Try
+            Dim strNo As String = ""
+            If conn.State <> ConnectionState.Open Then conn.Open()
+
+            Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
+            ' A query that returns no row makes ToString throw. The catch then shows a message and
+            ' returns Nothing.
+            strNo = cmd.ExecuteScalar.ToString()
+            Return strNo
+        Catch ex As Exception
+            MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
+            Return Nothing
+        End Try
+    End Function
+	
+    ''' <summary>
+    ''' Only the shared reference is dropped; the connection is not closed. The next constructor
+    ''' builds a fresh one.
+    ''' </summary>
+    Public Sub ClearConnect()
+		defaultinstinct=Nothing
+    End Sub
+
+End Class

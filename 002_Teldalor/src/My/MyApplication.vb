@@ -1,0 +1,18 @@
+Namespace My
+    Partial Class MyApplication
+
+
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
+
+        End Sub
+
+        <System.STAThread()> _
+        Shared Sub Main()
+            System.Windows.Forms.Application.EnableVisualStyles()
+            ' Run returns only when the splash form closes, so MainForm is created only after
+            ' that.
+            System.Windows.Forms.Application.Run(New Global.Teldalor.SplashScreen1())
+            System.Windows.Forms.Application.Run(New Global.Teldalor.MainForm())
+        End Sub
+    End Class
+End Namespace
