@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Threading;
 using System.Threading.Tasks;
-using TeldaLor.BLE_PcLink.FileOperate;
-using TeldaLor.BLE_PcLink.Functions;
 using TeldaLor.BLE_PcLink.Config;
 
 using Windows.Security.Credentials;

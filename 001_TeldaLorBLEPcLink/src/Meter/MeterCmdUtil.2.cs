@@ -4,29 +4,8 @@ namespace TeldaLor.BLE_PcLink.Meter
     /// <summary>
     /// MeterCmdUtil
     /// </summary>
-    public static class MeterCmdUtil
+    public static partial class MeterCmdUtil
     {
-        /// <summary>
-        /// Null gives false. The sum is compared with the second-to-last byte, and the last byte is
-        /// not checked.
-        /// </summary>
-        public static bool IsDoLastByteCheckSumSuccess(byte[] receiveBytes)
-        {
-            bool isSuccess = false;
-            if (receiveBytes != null)
-            {
-                if (MeterCmdUtil.CalculationCheckSum(receiveBytes) == receiveBytes[receiveBytes.Length - 2])
-                {
-                    isSuccess = true;
-                }
-                else
-                {
-                    isSuccess = false;
-                }
-            }
-            return isSuccess;
-        }
-
         public static byte CalculationCheckSum(byte[] ReceiveCMD)
         {
             // Sums every byte except the last two, wrapping modulo 256. For example, 0x51 + 0x47 +

@@ -6,7 +6,7 @@ using TeldaLor.BLE_PcLink.Exceptions;
 
 namespace TeldaLor.BLE_PcLink.Meter
 {
-    public static class MeterCmdUtil
+    public static partial class MeterCmdUtil
     {
         /// <summary>
         /// Formats bytes for logging, e.g. {0x51,0xA3} gives "[51,A3]"; null gives the text "null".

@@ -2,6 +2,7 @@ Option Strict On
 Option Explicit On
 
 
+#If _MyType = "WindowsForms" Then
 Namespace My
 
     Partial Friend Class MyApplication
@@ -26,3 +27,4 @@ Namespace My
         End Sub
     End Class
 End Namespace
+#End If

@@ -4,7 +4,7 @@ namespace TeldaLor.BLE_PcLink.Meter.Record
     /// <summary>
     /// Common base type returned by GetRecord.
     /// </summary>
-    public abstract class AbstractRecord
+    public abstract partial class AbstractRecord
     {
         /// <summary>
         /// Constructor for record class.

@@ -6,7 +6,7 @@ namespace TeldaLor.BLE_PcLink.Meter.Record
     /// <summary>
     /// Base of all decoded records; keeps the raw reply bytes for logging.
     /// </summary>
-    public abstract class AbstractRecord
+    public abstract partial class AbstractRecord
     {
         protected byte[] recordRawBytes;
         protected DateTime measureDateTime;
