@@ -187,10 +187,10 @@ Public Class BPPrintReport
             Dim g As List(Of Double) = groups(i - 1)
             Dim fAVG As Double = If(g.Count > 0, g.Average(), 0)
             report.SetParameterValue(sPrefix & "N" & i, g.Count)
-            report.SetParameterValue(sPrefix & "AVG" & i, Math.Round(fAVG, 1))
+            report.SetParameterValue(sPrefix & "AVG" & i, Math.Round(fAVG, 2))
             report.SetParameterValue(sPrefix & "Max" & i, If(g.Count > 0, g.Max(), 0))
             report.SetParameterValue(sPrefix & "Min" & i, If(g.Count > 0, g.Min(), 0))
-            report.SetParameterValue(sPrefix & "SD" & i, Math.Round(If(g.Count > 1, Math.Sqrt(g.Sum(Function(f) (f - fAVG) ^ 2) / (g.Count - 1)), 0), 1))
+            report.SetParameterValue(sPrefix & "SD" & i, Math.Round(If(g.Count > 1, Math.Sqrt(g.Sum(Function(f) (f - fAVG) ^ 2) / (g.Count - 1)), 0), 2))
             report.SetParameterValue(sPrefix & "P" & i, PercentValue(values.Count, g.Count))
         Next
     End Sub
