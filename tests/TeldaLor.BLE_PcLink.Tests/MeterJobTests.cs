@@ -90,6 +90,13 @@ namespace TeldaLor.BLE_PcLink.Tests
         }
 
         [Fact]
+        public void MeterInfoOfOlderModelsComesFromTheModelQuery()
+        {
+            MeterInfo info = Bg("model=42\n", "0000").GetMeterInfo();
+            Assert.Equal("0042//1", info.ProjectNo + "/" + info.SubModel + "/" + info.UserNumber);
+        }
+
+        [Fact]
         public void ReadsAndSetsTheClock()
         {
             GenBpmMeter meter = Bp("");
