@@ -13,6 +13,8 @@ Namespace My
             ' that.
             System.Windows.Forms.Application.Run(New Global.Teldalor.SplashScreen1())
             System.Windows.Forms.Application.Run(New Global.Teldalor.MainForm())
+            ' SaveMySettingsOnExit is not wired with a custom Sub Main, so settings are saved here.
+            My.Settings.Save()
         End Sub
     End Class
 End Namespace
