@@ -9,22 +9,10 @@ Public Class BGDataCondition
         Chart = 1
     End Enum
 
-    Private eConditionType As DataConditionType = DataConditionType.DataList
-
     ''' <summary>
-    ''' The chart kind is offered on the chart pages only; only the list offers all parameters at
-    ''' once (99), since a chart and a report show one parameter.
+    ''' Set by the page's designer; the chart kind is offered on the chart pages only.
     ''' </summary>
-    Public Property ConditionType() As DataConditionType
-        Get
-            Return eConditionType
-        End Get
-        Set(ByVal value As DataConditionType)
-            eConditionType = value
-            Label4.Visible = (value = DataConditionType.Chart)
-            ChartGroupComboBox1.Visible = (value = DataConditionType.Chart)
-        End Set
-    End Property
+    Public Property ConditionType As DataConditionType = DataConditionType.DataList
 
     ''' <summary>
     ''' Fills the combos. The pages call it on load, before they read a SelectedValue.
@@ -38,7 +26,7 @@ Public Class BGDataCondition
         Dim dt As New DataTable
         dt.Columns.Add("name", GetType(System.String))
         dt.Columns.Add("value", GetType(System.Int32))
-        If eConditionType = DataConditionType.DataList Then
+        If ConditionType = DataConditionType.DataList Then
             dt.Rows.Add(MainForm.Default.rm.GetString("RAll"), 99)
         End If
         ' The parameters offered are the set bits of the MPShow setting, read from the rightmost
@@ -56,7 +44,9 @@ Public Class BGDataCondition
 
         addDateRangeData(CB_Date_Range)
         SlotComboBox1.addSlotData(SlotComboBox.ComboBoxType.Query)
-        If eConditionType = DataConditionType.Chart Then ChartGroupComboBox1.addBPChartGroupData()
+        Label4.Visible = (ConditionType = DataConditionType.Chart)
+        ChartGroupComboBox1.Visible = (ConditionType = DataConditionType.Chart)
+        If ConditionType = DataConditionType.Chart Then ChartGroupComboBox1.addBPChartGroupData()
     End Sub
 
     ''' <summary>

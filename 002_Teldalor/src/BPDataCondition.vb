@@ -9,21 +9,10 @@ Public Class BPDataCondition
         Chart = 1
     End Enum
 
-    Private eConditionType As DataConditionType = DataConditionType.DataList
-
     ''' <summary>
-    ''' The chart kind is offered on the chart pages only.
+    ''' Set by the page's designer; the chart kind is offered on the chart pages only.
     ''' </summary>
-    Public Property ConditionType() As DataConditionType
-        Get
-            Return eConditionType
-        End Get
-        Set(ByVal value As DataConditionType)
-            eConditionType = value
-            Label5.Visible = (value = DataConditionType.Chart)
-            BpChartGroupComboBox1.Visible = (value = DataConditionType.Chart)
-        End Set
-    End Property
+    Public Property ConditionType As DataConditionType = DataConditionType.DataList
 
     ''' <summary>
     ''' Fills the combos. The pages call it on load, before they read a SelectedValue.
@@ -39,7 +28,9 @@ Public Class BPDataCondition
         CB_TimeRange.Items.Add(MainForm.Default.rm.GetString("RAll"))
         CB_TimeRange.Items.Add(MainForm.Default.rm.GetString("DateRange_Custom"))
         CB_TimeRange.SelectedIndex = 0
-        If eConditionType = DataConditionType.Chart Then BpChartGroupComboBox1.addBPChartGroupData()
+        Label5.Visible = (ConditionType = DataConditionType.Chart)
+        BpChartGroupComboBox1.Visible = (ConditionType = DataConditionType.Chart)
+        If ConditionType = DataConditionType.Chart Then BpChartGroupComboBox1.addBPChartGroupData()
     End Sub
 
     Private Sub CB_DataRange_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CB_DataRange.SelectedIndexChanged
