@@ -1,6 +1,7 @@
 Imports System.Data.OleDb
 Imports System.Globalization
 Imports System.IO
+Imports MeasureType = Teldalor.GetDBData.MeasureType
 
 ''' <summary>
 ''' Data access, conversions and texts shared by the pages. Every query goes through DBAccess_OleDB on
@@ -39,18 +40,6 @@ Module PublicFunction
         AC = 1
         PC = 2
         All = 99
-    End Enum
-
-    Public Enum DB_MPType
-        Glucose = 0
-        Ketone = 1
-        CHOL = 2
-        UA = 3
-        Lactate = 4
-        Hb = 5
-        HCT = 6
-        BP = 7
-        IRT = 8
     End Enum
 
     ''' <summary>
@@ -279,15 +268,15 @@ Module PublicFunction
         Dim measure As Integer = -1
         Select Case column.ToUpper
             Case "MPSHOW"
-                If bitIndex <= DB_MPType.HCT Then measure = bitIndex
+                If bitIndex <= MeasureType.HCT Then measure = bitIndex
             Case "BPSHOW"
-                If bitIndex = 0 Then measure = DB_MPType.BP
+                If bitIndex = 0 Then measure = MeasureType.BP
             Case "IRTSHOW"
-                If bitIndex = 0 Then measure = DB_MPType.IRT
+                If bitIndex = 0 Then measure = MeasureType.IRT
         End Select
         If measure >= 0 Then
             m.Name = MeasureName(measure)
-            m.measureType = CType(measure, GetDBData.MeasureType)
+            m.measureType = CType(measure, MeasureType)
         End If
         Return m
     End Function
@@ -307,9 +296,9 @@ Module PublicFunction
     Public Function getParasTypeName2(ByVal pType As Integer, ByVal measure As Integer) As String
         Select Case pType
             Case ParasType.BP
-                Return MeasureName(DB_MPType.BP)
+                Return MeasureName(MeasureType.BP)
             Case ParasType.IRT
-                Return MeasureName(DB_MPType.IRT)
+                Return MeasureName(MeasureType.IRT)
         End Select
         Return MeasureName(measure)
     End Function
@@ -389,27 +378,27 @@ Module PublicFunction
     ''' </summary>
     Private Function UserUnit(ByVal measure As Integer) As Integer
         Select Case measure
-            Case DB_MPType.Glucose
+            Case MeasureType.Glucose
                 Return My.Settings.GlucoseUnit
-            Case DB_MPType.Ketone
+            Case MeasureType.Ketone
                 Return My.Settings.KetoneUnit
-            Case DB_MPType.CHOL
+            Case MeasureType.CHOL
                 Return My.Settings.CHOLUnit
-            Case DB_MPType.UA
+            Case MeasureType.UA
                 Return My.Settings.UAUnit
-            Case DB_MPType.Lactate
+            Case MeasureType.Lactate
                 Return My.Settings.LactateUnit
-            Case DB_MPType.Hb
+            Case MeasureType.Hb
                 Return My.Settings.HbUnit
-            Case DB_MPType.HCT
+            Case MeasureType.HCT
                 Return My.Settings.HCTUnit
-            Case DB_MPType.BP, 11, 12, 13
+            Case MeasureType.BP, 11, 12, 13
                 Return My.Settings.SBPUnit
-            Case DB_MPType.IRT
+            Case MeasureType.IRT
                 Return My.Settings.SThermoUnit
-            Case GetDBData.MeasureType.HeightUnit
+            Case MeasureType.HeightUnit
                 Return My.Settings.SHeightUnit
-            Case GetDBData.MeasureType.WeightUnit
+            Case MeasureType.WeightUnit
                 Return My.Settings.SWeightUnit
         End Select
         Return 0
@@ -428,20 +417,20 @@ Module PublicFunction
     ''' </summary>
     Private Function ToUnit(ByVal measure As Integer, ByVal value As Double) As Double
         Dim unit As Integer = UserUnit(measure)
-        If measure = DB_MPType.IRT AndAlso unit = 256 Then Return value * 9 / 5 + 32
+        If measure = MeasureType.IRT AndAlso unit = 256 Then Return value * 9 / 5 + 32
         Return value * UnitFactor(measure, unit)
     End Function
 
     Private Function FromUnit(ByVal measure As Integer, ByVal value As Double) As Double
         Dim unit As Integer = UserUnit(measure)
-        If measure = DB_MPType.IRT AndAlso unit = 256 Then Return (value - 32) * 5 / 9
+        If measure = MeasureType.IRT AndAlso unit = 256 Then Return (value - 32) * 5 / 9
         Return value / UnitFactor(measure, unit)
     End Function
 
     Private Function UnitFactor(ByVal measure As Integer, ByVal unit As Integer) As Double
-        If unit = 2 AndAlso measure = DB_MPType.Glucose Then Return 1 / 18
-        If unit = 2 AndAlso measure = DB_MPType.CHOL Then Return 1 / 38.67
-        If unit = 4 AndAlso measure = DB_MPType.UA Then Return 59.48
+        If unit = 2 AndAlso measure = MeasureType.Glucose Then Return 1 / 18
+        If unit = 2 AndAlso measure = MeasureType.CHOL Then Return 1 / 38.67
+        If unit = 4 AndAlso measure = MeasureType.UA Then Return 59.48
         Return 1
     End Function
 
@@ -453,7 +442,7 @@ Module PublicFunction
             Case 2, 8, 128, 256
                 Return 1
             Case 1
-                If measure = DB_MPType.UA Then Return 1
+                If measure = MeasureType.UA Then Return 1
         End Select
         Return 0
     End Function
@@ -476,7 +465,7 @@ Module PublicFunction
         End Select
         Dim measure As Integer = Array.IndexOf(DLLCodes, Convert.ToInt32(parasSubType))
         Dim v As Double = Convert.ToDouble(value)
-        If measure = DB_MPType.UA OrElse measure = DB_MPType.Ketone OrElse measure = DB_MPType.Lactate OrElse measure = DB_MPType.Hb Then v = v / 10
+        If measure = MeasureType.UA OrElse measure = MeasureType.Ketone OrElse measure = MeasureType.Lactate OrElse measure = MeasureType.Hb Then v = v / 10
         Return FormatMeasure(measure, ToUnit(measure, v))
     End Function
 
@@ -488,7 +477,7 @@ Module PublicFunction
     ''' Temperatures are stored in tenths of a degree Celsius and shown in the user's unit.
     ''' </summary>
     Public Function ThermoValueTransfer(ByVal value As Single, ByVal round As Integer) As String
-        Return Math.Round(ToUnit(DB_MPType.IRT, CDbl(value) / 10), round, MidpointRounding.AwayFromZero).ToString("F" & round)
+        Return Math.Round(ToUnit(MeasureType.IRT, CDbl(value) / 10), round, MidpointRounding.AwayFromZero).ToString("F" & round)
     End Function
 
     ''' <summary>

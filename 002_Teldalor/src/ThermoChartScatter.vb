@@ -86,7 +86,7 @@ Public Class ThermoChartScatter
 
         ' Low and High stay 0 unless getTarget writes them. The same target band goes to all three
         ' chart styles.
-        getTarget(Low, High, Convert.ToInt16(DB_MPType.IRT))
+        getTarget(Low, High, Convert.ToInt16(GetDBData.MeasureType.IRT))
         Select Case ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.SelectedIndex
             Case 0
                 ''Linear Trend
