@@ -16,7 +16,7 @@ Public Class BPPrintReport
     ''' The resource key of the reported parameter, and its type for the chart's unit and band.
     ''' </summary>
     Protected sParaKey As String = "BP"
-    Protected iChartType As Int16 = 7
+    Protected iChartType As Integer = GetDBData.MeasureType.BP
     ''' <summary>
     ''' Per value of a reading, in the order getValues gives them: its name (column MR_name of the
     ''' readings table, prefix of its parameters), its caption key, and its type for the targets
@@ -24,7 +24,7 @@ Public Class BPPrintReport
     ''' </summary>
     Protected sValueNames() As String = {"Sys", "Dia", "Pulse"}
     Protected sValueCaptions() As String = {"DataGridView_Sys", "DataGridView_Dia", "Pulse"}
-    Protected iValueTypes() As Int16 = {11, 12, 13}
+    Protected iValueTypes() As Integer = {11, 12, 13}
     Protected R2CC As New Record2CarolChart
 
     ''' <summary>
@@ -172,7 +172,7 @@ Public Class BPPrintReport
     ''' standard deviation and share of all readings for all readings (1), those above the upper
     ''' target (2), those within the targets (3) and those below the lower target (4).
     ''' </summary>
-    Private Sub setReportValue(ByVal report As ReportDocument, ByVal sPrefix As String, ByVal iType As Int16, ByVal values As List(Of Double))
+    Private Sub setReportValue(ByVal report As ReportDocument, ByVal sPrefix As String, ByVal iType As Integer, ByVal values As List(Of Double))
         Dim fUTarget As Double = Convert.ToDouble(getUserProfil_TargerRange(iType, True))
         Dim fLTarget As Double = Convert.ToDouble(getUserProfil_TargerRange(iType, False))
         report.SetParameterValue(sPrefix & "UTraget", getUserProfil_TargerRange(iType, True))

@@ -12,10 +12,10 @@ Public Class ThermoPrintReport
         MyBase.New()
         iParasType = 2
         sParaKey = "Thermo"
-        iChartType = Convert.ToInt16(DB_MPType.IRT)
+        iChartType = GetDBData.MeasureType.IRT
         sValueNames = New String() {"Value1"}
         sValueCaptions = New String() {"DownLoad_DataGridView_Value"}
-        iValueTypes = New Int16() {8}
+        iValueTypes = New Integer() {GetDBData.MeasureType.IRT}
     End Sub
 
     Protected Overrides Function newReport() As ReportDocument

@@ -29,7 +29,7 @@ Public Class DatabaseTests
     ''' <summary>
     ''' A complete profile row, as the add-user dialog will store one.
     ''' </summary>
-    Private Shared Function AddUser(ByVal userID As String) As DataRow
+    Friend Shared Function AddUser(ByVal userID As String) As DataRow
         Call New DBAccess_OleDB(Path.Combine("TeldalorData", "Result.teldalor")).ExecuteCmd(
             "INSERT INTO UserProfile (UserID, UserName, Birthday, Gender, Height, Weight, LanguageNo, HeightUnit, WeightUnit, GlucoseUnit, KetoneUnit, CHOLUnit, UAUnit, LactateUnit, HbUnit, HCTUnit, BPUnit, IRTUnit, MeterNo, MeterUserNo, ConWay, MeterComPort, MeterBLEMAC, SlotTime1, SlotTime2, SlotTime3, SlotTime4, SlotTime5, SlotTime6, SlotTime7, " &
             "GlucoseLower, GlucoseUpper, KetoneLower, KetoneUpper, CHOLLower, CHOLUpper, UALower, UAUpper, LactateLower, LactateUpper, HbLower, HbUpper, HCTLower, HCTUpper, IRTLower, IRTUpper, SysLower, SysUpper, DiaLower, DiaUpper, PulseLower, PulseUpper) " &
