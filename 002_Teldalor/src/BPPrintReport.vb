@@ -43,8 +43,8 @@ Public Class BPPrintReport
     End Function
 
     ''' <summary>
-    ''' The chart's readings, parameter and unit: blood pressure (systolic, diastolic and pulse) in
-    ''' mmHg, the parameter 5 and unit 3 BGPrintReport charts blood pressure with.
+    ''' The chart's readings, parameter and unit: blood pressure (systolic, diastolic and pulse) as
+    ''' the parameter 5 and unit 3 of BGPrintReport's blood pressure case.
     ''' </summary>
     Protected Overridable Function getChartData(ByVal dt As DataTable, ByRef para As LTParaEnum, ByRef unit As MPUnitEnum) As stTOchart
         para = CType(5, LTParaEnum)
@@ -106,61 +106,46 @@ Public Class BPPrintReport
             Dim stChartData As stTOchart = getChartData(dt, para, unit)
             Dim sPara As String = MainForm.Default.rm.GetString(sParaKey)
             Dim sUnit As String = getUserSetting_Unit_Name(iChartType)
-            Dim sAxis As String = BpDataCondition1.BpChartGroupComboBox1.ComboBox1.Text
-            Dim sSlotNames() As String = Array.ConvertAll(sValueCaptions, Function(k) MainForm.Default.rm.GetString(k))
             Dim Low As Single = 0
             Dim High As Single = 0
             getTarget(Low, High, iChartType)
 
-            Select Case BpDataCondition1.BpChartGroupComboBox1.ComboBox1.SelectedIndex
+            ' The three chart kinds take the same settings; only the date trend takes the span.
+            Dim iKind As Integer = BpDataCondition1.BpChartGroupComboBox1.ComboBox1.SelectedIndex
+            Dim folChart As Object
+            Select Case iKind
                 Case 0
-                    Dim folChart As New LinearTrend(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
-                    folChart.Para1DataList = stChartData.retList
+                    folChart = New LinearTrend(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
                     folChart.Para1MaxRecordCountByDate = stChartData.i1DayMaxCount
-                    folChart.setSlotisAll(99)
-                    folChart.setSlotName(sSlotNames)
-                    folChart.setHiLoName(MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi"))
-                    folChart.setAxisTitle(sAxis, 0, 0, 0, 0, sPara & " (" & sUnit & ")", 0, 0, 0, 0)
-                    folChart.setShowP1Para = sPara
-                    folChart.setPara1TargetRange(Low, High, sPara & " " & MainForm.Default.rm.GetString("TargetRange"))
-                    folChart.ExeQuery(para, SDate, EDate, unit, sUnit, True)
-                    folChart.showChart()
-                    Return folChart.getImage
                 Case 1
-                    Dim folChart As New LinearTrendByTime(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
-                    folChart.Para1DataList = stChartData.retList
-                    folChart.setSlotisAll(99)
-                    folChart.setSlotName(sSlotNames)
-                    folChart.setHiLoName(MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi"))
-                    folChart.setAxisTitle(sAxis, 0, 0, 0, 0, sPara & " (" & sUnit & ")", 0, 0, 0, 0)
-                    folChart.setShowP1Para = sPara
+                    folChart = New LinearTrendByTime(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
                     folChart.TimeStyle = MPTimeTrendEnum.Avg
-                    folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
-                    folChart.setPara1TargetRange(Low, High, sPara & " " & MainForm.Default.rm.GetString("TargetRange"))
-                    folChart.ExeQuery(para, unit, sUnit, True, True)
-                    folChart.showChart()
-                    Return folChart.getImage
                 Case 2
                     ' WeekDay_2 to WeekDay_7 first and WeekDay_1 last, as the chart pages order them.
                     Dim oDayOfWeekList As New List(Of String)
                     For Each i As Integer In New Integer() {2, 3, 4, 5, 6, 7, 1}
                         oDayOfWeekList.Add(MainForm.Default.rm.GetString("WeekDay_" & i))
                     Next
-                    Dim folChart As New LinearTrendByWeek(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
+                    folChart = New LinearTrendByWeek(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
                     folChart.setWeekList = oDayOfWeekList
-                    folChart.Para1DataList = stChartData.retList
-                    folChart.setSlotisAll(99)
-                    folChart.setSlotName(sSlotNames)
-                    folChart.setHiLoName(MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi"))
-                    folChart.setAxisTitle(sAxis, 0, 0, 0, 0, sPara & " (" & sUnit & ")", 0, 0, 0, 0)
-                    folChart.setShowP1Para = sPara
-                    folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
-                    folChart.setPara1TargetRange(Low, High, sPara & " " & MainForm.Default.rm.GetString("TargetRange"))
-                    folChart.ExeQuery(para, unit, sUnit, True, True)
-                    folChart.showChart()
-                    Return folChart.getImage
+                Case Else
+                    Return Nothing
             End Select
-            Return Nothing
+            folChart.Para1DataList = stChartData.retList
+            folChart.setSlotisAll(99)
+            folChart.setSlotName(Array.ConvertAll(sValueCaptions, Function(k) MainForm.Default.rm.GetString(k)))
+            folChart.setHiLoName(MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi"))
+            folChart.setAxisTitle(BpDataCondition1.BpChartGroupComboBox1.ComboBox1.Text, 0, 0, 0, 0, sPara & " (" & sUnit & ")", 0, 0, 0, 0)
+            folChart.setShowP1Para = sPara
+            folChart.setPara1TargetRange(Low, High, sPara & " " & MainForm.Default.rm.GetString("TargetRange"))
+            If iKind = 0 Then
+                folChart.ExeQuery(para, SDate, EDate, unit, sUnit, True)
+            Else
+                folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
+                folChart.ExeQuery(para, unit, sUnit, True, True)
+            End If
+            folChart.showChart()
+            Return folChart.getImage
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             Return Nothing
