@@ -153,9 +153,10 @@ Public Class BPPrintReport
     End Function
 
     ''' <summary>
-    ''' Sets one value's targets and unit and its statistics: count, average, maximum, minimum,
-    ''' standard deviation and share of all readings for all readings (1), those above the upper
-    ''' target (2), those within the targets (3) and those below the lower target (4).
+    ''' Sets one value's targets and unit and, for all its readings (1), those above the upper
+    ''' target (2), those within the targets (3) and those below the lower target (4), the count,
+    ''' average, maximum, minimum, standard deviation and share of all readings, as MPreportValue
+    ''' and PercentValue give them for glucose.
     ''' </summary>
     Private Sub setReportValue(ByVal report As ReportDocument, ByVal sPrefix As String, ByVal iType As Integer, ByVal values As List(Of Double))
         Dim fUTarget As Double = Convert.ToDouble(getUserProfil_TargerRange(iType, True))
