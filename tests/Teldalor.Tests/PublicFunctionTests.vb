@@ -24,6 +24,7 @@ Public Class DatabaseTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.SetCurrentDirectory(oldDir)
         Directory.Delete(tempDir, True)
+        Global.Teldalor.My.MySettings.Default.Reload()
     End Sub
 
     ''' <summary>
@@ -133,6 +134,7 @@ End Class
 ''' Conversions, slot rule and report statistics, in the user's units from My.Settings.
 ''' </summary>
 Public Class ConversionTests
+    Implements IDisposable
 
     Private ReadOnly settings As Global.Teldalor.My.MySettings = Global.Teldalor.My.MySettings.Default
 
@@ -141,6 +143,10 @@ Public Class ConversionTests
         settings.GlucoseUnit = 1
         settings.SHeightUnit = &H200
         settings.SWeightUnit = &H800
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        settings.Reload()
     End Sub
 
     <Fact>

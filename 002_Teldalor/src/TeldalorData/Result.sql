@@ -86,7 +86,8 @@ INSERT INTO SoftwareSetting VALUES (1, 512, 2048, 1, 2, 1, 1, 2, 8, 16, 32, 128,
 
 INSERT INTO LanguageName VALUES (1, 'en-US');
 
-INSERT INTO MeterInfo VALUES (1, 'Glucose meter 4183B (Bluetooth)', 'TD4183B', 1, 3, 0, 0, 1, 1, 0, 0);
+INSERT INTO MeterInfo VALUES (1, 'Glucose meter 4238 (Bluetooth)', 'TD4238', 1, 1, 0, 0, 1, 1, 0, 0);
 INSERT INTO MeterInfo VALUES (2, 'Glucose meter 4243 (cable)', 'TD4243', 1, 1, 0, 0, 1, 1, 0, 0);
-INSERT INTO MeterInfo VALUES (3, 'Blood pressure monitor 3128 (Bluetooth)', 'TD3128', 1, 0, 1, 0, 1, 1, 0, 0);
-INSERT INTO MeterInfo VALUES (4, 'Thermometer 1261 (Bluetooth)', 'TD1261', 1, 0, 0, 1, 1, 1, 0, 1);
+INSERT INTO MeterInfo VALUES (3, 'Glucose and blood pressure meter 3261 (Bluetooth)', 'TD3261', 2, 1, 1, 0, 1, 1, 0, 0);
+INSERT INTO MeterInfo VALUES (4, 'Blood pressure monitor 3128 (Bluetooth)', 'TD3128', 1, 0, 1, 0, 1, 1, 0, 0);
+INSERT INTO MeterInfo VALUES (5, 'Thermometer 1261 (Bluetooth)', 'TD1261', 1, 0, 0, 1, 1, 1, 0, 1);
