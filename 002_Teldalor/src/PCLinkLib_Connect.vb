@@ -86,7 +86,7 @@ Partial Public Class PCLinkLib_Connect
             ' The shared BLE link from any earlier meter is dropped before connecting.
             myConn_BLE = Nothing
             sMeterMAC = sMAC
-            Return ConnectByBLE(BLE_PcLink.Meter.MeterType.bt, sMeterMAC)
+            Return ConnectByBLE(BLEMeterType(Meter_ID), sMeterMAC)
         End If
     End Function
     ''' <summary>
@@ -276,7 +276,7 @@ Partial Public Class PCLinkLib_Connect
 
                     If bConRes Then
 
-                        Dim MeterInfo As PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
+                        Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
                         Dim sProjectNo As String
                         ' A ProjectNo of six or more characters keeps characters 2 to 5, otherwise
                         ' its first four: "TD4183" and "4183" both give "4183". A ProjectNo
@@ -523,7 +523,7 @@ Partial Public Class PCLinkLib_Connect
 
                         If bConRes Then
 
-                            Dim MeterInfo As PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
+                            Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
                             Dim sProjectNo As String
                             If MeterInfo.ProjectNo.Length >= 6 Then
                                 sProjectNo = MeterInfo.ProjectNo.Substring(2, 4)
@@ -703,14 +703,14 @@ Partial Public Class PCLinkLib_Connect
             If bIsCable Then
                 ' The byte is cast to the enum by numeric value, with no check that it names a
                 ' defined user.
-                Dim userNumb As PcLink.Meter.Record.MeterUserNo = CType(UserNo, PcLink.Meter.Record.MeterUserNo)
-                Dim infomer As PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
+                Dim userNumb As BLE_PcLink.Meter.Record.MeterUserNo = CType(UserNo, BLE_PcLink.Meter.Record.MeterUserNo)
+                Dim infomer As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
                 ' A "3261" meter with submodel "E" has both users cleared, whatever UserNo says.
                 ' The full ProjectNo is compared here, not the four-character slice used while
                 ' connecting.
                 If infomer.ProjectNo = "3261" AndAlso infomer.SubModel.ToUpper = "E" Then
-                    myMeter.ClearAllRecords(PcLink.Meter.Record.MeterUserNo.userA)
-                    myMeter.ClearAllRecords(PcLink.Meter.Record.MeterUserNo.userB)
+                    myMeter.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User1)
+                    myMeter.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
                     myMeter.ClearAllRecords(userNumb)
                 End If
@@ -718,8 +718,8 @@ Partial Public Class PCLinkLib_Connect
                 Dim userNumb As BLE_PcLink.Meter.Record.MeterUserNo = CType(UserNo, BLE_PcLink.Meter.Record.MeterUserNo)
                 Dim infomer As BLE_PcLink.Meter.Record.MeterInfo = myMeter_BLE.GetMeterInfo()
                 If infomer.ProjectNo = "3261" AndAlso infomer.SubModel.ToUpper() = "E" Then
-                    myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.userA)
-                    myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.userB)
+                    myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User1)
+                    myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
                     myMeter_BLE.ClearAllRecords(userNumb)
                 End If
@@ -840,7 +840,7 @@ Partial Public Class PCLinkLib_Connect
             Dim dataCountB As Integer = 0
             Dim dataCount As Integer = 0
             If bIsCable Then
-                If CType(infomation, PcLink.Meter.Record.MeterInfo).ProjectNo = "3261" AndAlso CType(infomation, PcLink.Meter.Record.MeterInfo).SubModel.ToUpper = "E" Then
+                If CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).ProjectNo = "3261" AndAlso CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
@@ -857,11 +857,11 @@ Partial Public Class PCLinkLib_Connect
             ' counts.
             If bIsFor4241E = True Then
                 If bIsCable Then
-                    dataCountA = myMeter.GetRecordAmount(PcLink.Meter.Record.MeterUserNo.userA)
-                    dataCountB = myMeter.GetRecordAmount(PcLink.Meter.Record.MeterUserNo.userB)
+                    dataCountA = myMeter.GetRecordAmount(BLE_PcLink.Meter.Record.MeterUserNo.User1)
+                    dataCountB = myMeter.GetRecordAmount(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
-                    dataCountA = myMeter_BLE.GetRecordAmount(BLE_PcLink.Meter.Record.MeterUserNo.userA)
-                    dataCountB = myMeter_BLE.GetRecordAmount(BLE_PcLink.Meter.Record.MeterUserNo.userB)
+                    dataCountA = myMeter_BLE.GetRecordAmount(BLE_PcLink.Meter.Record.MeterUserNo.User1)
+                    dataCountB = myMeter_BLE.GetRecordAmount(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 End If
 
                 dataCount = dataCountA + dataCountB
@@ -924,7 +924,7 @@ Partial Public Class PCLinkLib_Connect
                             ' Contains("BloodGlucose") is also true for the 2in1 type name and
                             ' would send it down the wrong branch.
                             If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -936,7 +936,7 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
                             ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As PcLink.Meter.Record.BloodGlucose = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -948,7 +948,7 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
                             ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As PcLink.Meter.Record.BloodPressure = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -959,7 +959,7 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As PcLink.Meter.Record.Temperature = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1064,13 +1064,13 @@ Partial Public Class PCLinkLib_Connect
 
 
                     If bIsCable Then
-                        Dim recordList As PcLink.Meter.Record.AbstractRecord
+                        Dim recordList As BLE_PcLink.Meter.Record.AbstractRecord
                         recordList = myMeter.GetRecord(source_start, userNo)
                         Application.DoEvents()
                         If Not recordList Is Nothing Then
 
                             If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1082,7 +1082,7 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
                             ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As PcLink.Meter.Record.BloodGlucose = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1094,7 +1094,7 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
                             ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As PcLink.Meter.Record.BloodPressure = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1105,7 +1105,7 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As PcLink.Meter.Record.Temperature = recordList
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1265,7 +1265,7 @@ Partial Public Class PCLinkLib_Connect
     ''' to "05". Parameter 1 must be below 16 or the Byte conversion throws, and a parameter 2 above
     ''' 15 spills into the high nibble. Hex digits come out lowercase.
     ''' </summary>
-    Private Function jBGType(ByVal bloodParameter1 As BloodParameter1, ByVal bloodParameter2 As BloodParameter2) As String
+    Private Function jBGType(ByVal bloodParameter1 As BLE_PcLink.Meter.Record.BloodParameter1, ByVal bloodParameter2 As BLE_PcLink.Meter.Record.BloodParameter2) As String
         Dim val As Integer
         Dim sReturn As String = ""
         val = CType(bloodParameter1, Integer) << 4
