@@ -22,13 +22,16 @@ Partial Public Class PCLinkLib_Connect
     End Function
 
     ''' <summary>
-    ''' The BLE library's kind of the meter listed under Meter_ID, from the MeterType column of the
-    ''' meter list.
+    ''' The BLE library's kind of the meter listed under Meter_ID, from what the meter list says it
+    ''' measures: glucose (MPShow), blood pressure (BPShow) or temperature (IRTShow).
     ''' </summary>
     Private Function BLEMeterType(ByVal Meter_ID As String) As BLE_PcLink.Meter.MeterType
         For Each row As DataRow In dt_AllMeter.Rows
             If row("MeterID").ToString = Meter_ID Then
-                Return [Enum].Parse(GetType(BLE_PcLink.Meter.MeterType), row("MeterType").ToString)
+                If row("BPShow") > 0 Then
+                    Return If(row("MPShow") > 0, BLE_PcLink.Meter.MeterType.BGandBP, BLE_PcLink.Meter.MeterType.BP)
+                End If
+                Return If(row("IRTShow") > 0, BLE_PcLink.Meter.MeterType.IRT, BLE_PcLink.Meter.MeterType.BG)
             End If
         Next
         Throw New ArgumentException(Meter_ID)
