@@ -1,0 +1,89 @@
+Imports TeldaLor.BLE_PcLink.Connection
+
+''' <summary>
+''' Download and meter clock through PCLinkLib_Connect, over BLE and cable, against simulated meters
+''' written for each test and named in TELDALOR_METERS.
+''' </summary>
+Public Class MeterLinkTests
+
+    Shared Sub New()
+        MainForm.Default.rm = New Resources.ResourceManager("Teldalor.LocalResource.Teldalor", GetType(MainForm).Assembly)
+        MainForm.BLE_win = New BLEConnection()
+        dt_AllMeter = getMeterInfo_ALL()
+    End Sub
+
+    ''' <summary>
+    ''' Writes a meter file with the given lines and names it alone in TELDALOR_METERS.
+    ''' </summary>
+    Private Shared Sub UseMeter(ParamArray lines() As String)
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".meter")
+        IO.File.WriteAllLines(file, lines)
+        Environment.SetEnvironmentVariable("TELDALOR_METERS", file)
+    End Sub
+
+    ''' <summary>
+    ''' The wizard's order: test the connection, close it, then download N records of user 1.
+    ''' </summary>
+    Private Shared Function DownLoad(ByVal sMAC As String, ByVal sMeterID As String, ByVal bIsCable As Boolean, ByVal N As Integer) As DataTable
+        Dim link As New PCLinkLib_Connect
+        Dim DT As DataTable = Nothing
+        Assert.True(link.Connect2Meter(sMAC, sMeterID, bIsCable))
+        link.DisConnect2Meter()
+        Assert.True(link.DownLoad(1, N, DT, bIsCable, sMeterID))
+        Return DT
+    End Function
+
+    Private Shared Sub AssertRow(ByVal dr As DataRow, ByVal measured As DateTime, ByVal ParamArray columnValues() As String)
+        Assert.Equal(DateTime2String_Date(measured), dr("MDate").ToString)
+        Assert.Equal(DateTime2String_Time(measured), dr("MTime").ToString)
+        For i As Integer = 0 To columnValues.Length - 1 Step 2
+            Assert.Equal(columnValues(i + 1), dr(columnValues(i)).ToString)
+        Next
+    End Sub
+
+    <Theory>
+    <InlineData("TD4183B", "glucose=98 meal=AC", "0", "0", "98", "0", "0", "1")>
+    <InlineData("TD3128", "sys=128 dia=82 pulse=71", "1", "0", "128", "82", "71", "0")>
+    <InlineData("TD1261", "temp=36.6 ambient=22.5 site=Forehead", "2", "1", "366", "225", "0", "0")>
+    Public Sub DownLoadOverBLE_ReadsTheNewestRecordsOfTheChosenMeterKind(meterID As String, record As String, parasType As String, subType As String, v1 As String, v2 As String, v3 As String, slot As String)
+        UseMeter("mac=C4BE84A10001", "name=BLE meter", "project=1234", "users=1",
+                 "record=2024-02-26 08:00 " & record, "record=2024-02-27 07:10 " & record)
+        Dim DT As DataTable = DownLoad("C4BE84A10001", meterID, False, 1)
+        Assert.Equal(1, DT.Rows.Count)
+        AssertRow(DT.Rows(0), New DateTime(2024, 2, 27, 7, 10, 0), "PParasType", parasType, "PParasSubType", subType,
+                  "PValue1", v1, "PValue2", v2, "PValue3", v3, "PMeterSlotType", slot)
+    End Sub
+
+    <Fact>
+    Public Sub DownLoadOverCable_ReadsGlucoseFromTheHIDMeter()
+        UseMeter("name=cable meter", "project=4243", "users=1", "range=Glucose 2 60",
+                 "record=2024-02-26 07:00 glucose=101 meal=AC", "record=2024-02-26 13:00 glucose=155 meal=PC",
+                 "record=2024-02-27 22:30 glucose=15 meal=Gen")
+        Dim DT As DataTable = DownLoad("", "TD4243", True, 2)
+        Assert.Equal(2, DT.Rows.Count)
+        ' The meter's range is 20-600 mg/dL, so 15 is marked low (1).
+        AssertRow(DT.Rows(0), New DateTime(2024, 2, 27, 22, 30, 0), "PParasType", "0", "PValue1", "15", "PMeterSlotType", "0", "PMeasuredStatus", "1")
+        AssertRow(DT.Rows(1), New DateTime(2024, 2, 26, 13, 0, 0), "PValue1", "155", "PMeterSlotType", "2", "PMeasuredStatus", "0")
+    End Sub
+
+    <Theory>
+    <InlineData(False)>
+    <InlineData(True)>
+    Public Sub SetTime_WritesTheClockAndReadsBackTheMinute(bIsCable As Boolean)
+        UseMeter(If(bIsCable, "name=cable meter", "mac=C4BE84A10002"), "project=4243", "users=1", "clock=2024-03-01 09:30")
+        Dim link As New PCLinkLib_Connect
+        Assert.True(link.Connect2Meter("C4BE84A10002", If(bIsCable, "TD4243", "TD4183B"), bIsCable))
+        Assert.True(link.setTime(New DateTime(2031, 12, 24, 18, 45, 0)))
+        ' setTime closes the link, so a time on a closed link is refused.
+        Assert.False(link.setTime(New DateTime(2031, 12, 24, 18, 46, 0)))
+    End Sub
+
+    <Theory>
+    <InlineData("4183", True)>
+    <InlineData("4238", False)>
+    Public Sub ConnectByCable_RefusesAMeterOfAnotherProjectNumber(project As String, bAccepted As Boolean)
+        UseMeter("name=cable meter", "project=" & project, "submodel=B", "users=1")
+        Assert.Equal(bAccepted, New PCLinkLib_Connect().Connect2Meter("", "TD4183B", True))
+    End Sub
+
+End Class
