@@ -22,12 +22,20 @@ Public Class MeterLinkTests
     End Sub
 
     ''' <summary>
+    ''' The pages' order: list the BLE devices (UC_Meter), then connect.
+    ''' </summary>
+    Private Shared Function Connect(ByVal link As PCLinkLib_Connect, ByVal sMAC As String, ByVal sMeterID As String, ByVal bIsCable As Boolean) As Boolean
+        If Not bIsCable Then MainForm.BLE_win.Find_BLE_Devices()
+        Return link.Connect2Meter(sMAC, sMeterID, bIsCable)
+    End Function
+
+    ''' <summary>
     ''' The wizard's order: test the connection, close it, then download N records of user 1.
     ''' </summary>
     Private Shared Function DownLoad(ByVal sMAC As String, ByVal sMeterID As String, ByVal bIsCable As Boolean, ByVal N As Integer) As DataTable
         Dim link As New PCLinkLib_Connect
         Dim DT As DataTable = Nothing
-        Assert.True(link.Connect2Meter(sMAC, sMeterID, bIsCable))
+        Assert.True(Connect(link, sMAC, sMeterID, bIsCable))
         link.DisConnect2Meter()
         Assert.True(link.DownLoad(1, N, DT, bIsCable, sMeterID))
         Return DT
@@ -72,7 +80,7 @@ Public Class MeterLinkTests
     Public Sub SetTime_WritesTheClockAndReadsBackTheMinute(bIsCable As Boolean)
         UseMeter(If(bIsCable, "name=cable meter", "mac=C4BE84A10002"), "project=4243", "users=1", "clock=2024-03-01 09:30")
         Dim link As New PCLinkLib_Connect
-        Assert.True(link.Connect2Meter("C4BE84A10002", If(bIsCable, "TD4243", "TD4183B"), bIsCable))
+        Assert.True(Connect(link, "C4BE84A10002", If(bIsCable, "TD4243", "TD4183B"), bIsCable))
         Assert.True(link.setTime(New DateTime(2031, 12, 24, 18, 45, 0)))
         ' setTime closes the link, so a time on a closed link is refused.
         Assert.False(link.setTime(New DateTime(2031, 12, 24, 18, 46, 0)))
