@@ -50,6 +50,7 @@ Public Class UC_MeterSet
         TabPage2.Text = MainForm.rm.GetString("MeterSet_SetTime")
         ' Removes TabPage1, so only the set-time page on TabPage2 is shown. Step_function only
         ' switches controls on TabPage2.
+        tabControl1.SelectedTab = TabPage2
         tabControl1.TabPages.RemoveAt(0)
     End Sub
 
