@@ -50,7 +50,7 @@ Public Class MeterLinkTests
     End Sub
 
     <Theory>
-    <InlineData("TD4183B", "glucose=98 meal=AC", "0", "0", "98", "0", "0", "1")>
+    <InlineData("TD4238", "glucose=98 meal=AC", "0", "0", "98", "0", "0", "1")>
     <InlineData("TD3128", "sys=128 dia=82 pulse=71", "1", "0", "128", "82", "71", "0")>
     <InlineData("TD1261", "temp=36.6 ambient=22.5 site=Forehead", "2", "1", "366", "225", "0", "0")>
     Public Sub DownLoadOverBLE_ReadsTheNewestRecordsOfTheChosenMeterKind(meterID As String, record As String, parasType As String, subType As String, v1 As String, v2 As String, v3 As String, slot As String)
@@ -80,7 +80,7 @@ Public Class MeterLinkTests
     Public Sub SetTime_WritesTheClockAndReadsBackTheMinute(bIsCable As Boolean)
         UseMeter(If(bIsCable, "name=cable meter", "mac=C4BE84A10002"), "project=4243", "users=1", "clock=2024-03-01 09:30")
         Dim link As New PCLinkLib_Connect
-        Assert.True(Connect(link, "C4BE84A10002", If(bIsCable, "TD4243", "TD4183B"), bIsCable))
+        Assert.True(Connect(link, "C4BE84A10002", If(bIsCable, "TD4243", "TD4238"), bIsCable))
         Assert.True(link.setTime(New DateTime(2031, 12, 24, 18, 45, 0)))
         ' setTime closes the link, so a time on a closed link is refused.
         Assert.False(link.setTime(New DateTime(2031, 12, 24, 18, 46, 0)))
