@@ -35,13 +35,14 @@ namespace Windows.Devices.Bluetooth.GenericAttributeProfile
         }
 
         /// <summary>
-        /// The device interface id of the meter's service: the service GUID, then the MAC between '_' and '#'.
+        /// The device interface id of the meter's service: the service GUID, then the MAC between '_' and '#'. A meter
+        /// on the cable has no MAC, so the library finds none in its id and does not list it.
         /// </summary>
         internal static string DeviceId(string selector, SimulatedMeter meter)
         {
             int open = selector.IndexOf('{');
             string service = selector.Substring(open, selector.IndexOf('}') - open + 1);
-            return @"\\?\BTHLEDevice#" + service + "_" + meter.Mac.ToLowerInvariant() + "#8&2f0c6d1&0&0001#{6e3bb679-4372-40c8-9eaa-4509df260cd8}";
+            return @"\\?\BTHLEDevice#" + service + "_" + (meter.Mac ?? "").ToLowerInvariant() + "#8&2f0c6d1&0&0001#{6e3bb679-4372-40c8-9eaa-4509df260cd8}";
         }
 
         /// <summary>
