@@ -1,6 +1,5 @@
 Imports System.IO
 Imports System.Text
-Imports System.Globalization
 Imports System.Runtime.InteropServices
 
 ''' <summary>
@@ -86,8 +85,8 @@ Public Class BPDataList
         End If
         ' Time index 0 is the whole day; otherwise both whole-minute bounds are inclusive.
         If BpDataCondition1.CB_TimeRange.SelectedIndex <> 0 Then
-            sSqlQueryString &= " and MTime >= '" & BpDataCondition1.DateTimePicker1.Value.ToString("HH:mm", CultureInfo.InvariantCulture) &
-                "' and MTime <= '" & BpDataCondition1.DateTimePicker2.Value.ToString("HH:mm", CultureInfo.InvariantCulture) & "'"
+            sSqlQueryString &= " and MTime >= '" & DateTime2String_Time(BpDataCondition1.DateTimePicker1.Value) &
+                "' and MTime <= '" & DateTime2String_Time(BpDataCondition1.DateTimePicker2.Value) & "'"
         End If
         sSqlQueryString &= " and PMeterSlotType != " & 3
         sSqlQueryString &= " Order by MDate Desc,MTime Desc"
