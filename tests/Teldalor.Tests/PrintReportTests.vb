@@ -31,21 +31,25 @@ Public Class PrintReportTests
 
         ' Targets: glucose 70-180 mg/dL, systolic 90-140, diastolic 60-90, pulse 60-100, 36.0-37.5 °C.
         PublicFunction.dr_Now_UserProfile = DatabaseTests.AddUser("P1")
+        Dim bg As String = PublicFunction.getMeterNo("TD4238")
+        Dim bp As String = PublicFunction.getMeterNo("TD3128")
+        Dim thermo As String = PublicFunction.getMeterNo("TD1261")
         For Each v As String In {"60", "100", "150", "200"}
-            AddReading(0, "1", v, "0", "0")
+            AddReading(0, bg, v, "0", "0")
         Next
-        AddReading(0, "1", "0", "0", "0", "2")
-        AddReading(1, "3", "150", "95", "70")
-        AddReading(1, "3", "120", "80", "110")
-        AddReading(1, "3", "130", "55", "50")
+        AddReading(0, bg, "0", "0", "0", "2")
+        AddReading(1, bp, "150", "95", "70")
+        AddReading(1, bp, "120", "80", "110")
+        AddReading(1, bp, "130", "55", "50")
         For Each v As String In {"355", "366", "370", "381"}
-            AddReading(2, "4", v, "0", "0")
+            AddReading(2, thermo, v, "0", "0")
         Next
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.SetCurrentDirectory(oldDir)
         Directory.Delete(tempDir, True)
+        Global.Teldalor.My.MySettings.Default.Reload()
     End Sub
 
     ''' <summary>
