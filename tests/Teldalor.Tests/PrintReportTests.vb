@@ -1,5 +1,4 @@
 Imports System.Globalization
-Imports System.Threading
 Imports System.Windows.Forms
 Imports CrystalDecisions.CrystalReports.Engine
 
@@ -10,14 +9,12 @@ Imports CrystalDecisions.CrystalReports.Engine
 Public Class PrintReportTests
     Implements IDisposable
 
-    Private ReadOnly oldDir As String = Directory.GetCurrentDirectory()
-    Private ReadOnly tempDir As String = Path.Combine(Path.GetTempPath(), "teldalor-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>
+    ''' The fresh database in a temporary working directory, as the data tests make it.
+    ''' </summary>
+    Private ReadOnly database As New DatabaseTests()
 
     Public Sub New()
-        Directory.CreateDirectory(tempDir)
-        Directory.SetCurrentDirectory(tempDir)
-        Call New DBAccess_OleDB(Path.Combine("TeldalorData", "Result.teldalor")).ClearConnect()
-        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         With Global.Teldalor.My.MySettings.Default
             .GlucoseUnit = 1
             .SBPUnit = 32
@@ -47,9 +44,7 @@ Public Class PrintReportTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        Directory.SetCurrentDirectory(oldDir)
-        Directory.Delete(tempDir, True)
-        Global.Teldalor.My.MySettings.Default.Reload()
+        database.Dispose()
     End Sub
 
     ''' <summary>
