@@ -45,7 +45,7 @@ Public Class BGDataCondition
         addDateRangeData(CB_Date_Range)
         SlotComboBox1.addSlotData(SlotComboBox.ComboBoxType.Query)
         ' A filter starts with every meal marker rather than the combo's own Gen.
-        SlotComboBox1.ComboBox1.SelectedValue = MeterSlotType.All
+        SlotComboBox1.ComboBox1.SelectedValue = CInt(MeterSlotType.All)
         Label4.Visible = (ConditionType = DataConditionType.Chart)
         ChartGroupComboBox1.Visible = (ConditionType = DataConditionType.Chart)
         If ConditionType = DataConditionType.Chart Then ChartGroupComboBox1.addBPChartGroupData()
