@@ -12,7 +12,8 @@ Namespace My
             ' Run returns only when the splash form closes, so MainForm is created only after
             ' that.
             System.Windows.Forms.Application.Run(New Global.Teldalor.SplashScreen1())
-            System.Windows.Forms.Application.Run(New Global.Teldalor.MainForm())
+            ' The forms' default instance (MainForm.rm in the pages) is the window that runs.
+            System.Windows.Forms.Application.Run(My.Forms.MainForm)
         End Sub
     End Class
 End Namespace
