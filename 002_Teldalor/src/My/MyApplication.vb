@@ -14,6 +14,8 @@ Namespace My
             System.Windows.Forms.Application.Run(New Global.Teldalor.SplashScreen1())
             ' The forms' default instance (MainForm.rm in the pages) is the window that runs.
             System.Windows.Forms.Application.Run(My.Forms.MainForm)
+            ' SaveMySettingsOnExit is not wired with a custom Sub Main, so settings are saved here.
+            My.Settings.Save()
         End Sub
     End Class
 End Namespace
