@@ -35,9 +35,10 @@ Public Class AddNewUser
         DTP_Birthday.CustomFormat = MainForm.sDateFormat
 
         ' Height and weight are typed in the units now set, as on the profile page.
-        TB_Height1.Visible = (My.Settings.SHeightUnit = &H400) : Label22.Visible = TB_Height1.Visible
+        Dim bFeet As Boolean = (My.Settings.SHeightUnit = &H400)
+        TB_Height1.Visible = bFeet : Label22.Visible = bFeet
         TB_Height1.Text = "0"
-        If TB_Height1.Visible Then
+        If bFeet Then
             Label21.Text = MainForm.Default.rm.GetString("UserProfile_feet")
             Label22.Text = MainForm.Default.rm.GetString("UserProfile_inch")
         Else
@@ -61,8 +62,7 @@ Public Class AddNewUser
     End Sub
 
     ''' <summary>
-    ''' Name/Value rows of the new profile, text values quoted as on the profile page. Height and
-    ''' weight are stored in cm and kg with a dot.
+    ''' Name/Value rows of the new profile. Height and weight are stored in cm and kg with a dot.
     ''' </summary>
     Private Function getUserProfileParameters() As DataTable
         Dim dtResult As New DataTable
@@ -72,10 +72,10 @@ Public Class AddNewUser
         Dim drSet As DataRow = PublicFunction.dt_SoftSetting.Rows(0)
 
         With dtResult.Rows
-            .Add("UserID", "'" & TB_UserID.Text.Trim.Replace("'", "''") & "'")
-            .Add("UserName", "'" & TB_UserName.Text.Trim.Replace("'", "''") & "'")
-            .Add("Birthday", "'" & PublicFunction.DateTime2String_Date(DTP_Birthday.Value) & "'")
-            .Add("Gender", If(RB_Male.Checked = True, "'0'", "'1'"))
+            .Add("UserID", TB_UserID.Text.Trim)
+            .Add("UserName", TB_UserName.Text.Trim)
+            .Add("Birthday", PublicFunction.DateTime2String_Date(DTP_Birthday.Value))
+            .Add("Gender", If(RB_Male.Checked = True, "0", "1"))
             .Add("Height", PublicFunction.chDBValue_Height(Convert.ToSingle(TB_Height.Text), Convert.ToSingle(TB_Height1.Text)).ToString("F", en))
             .Add("Weight", PublicFunction.chDBValue_Weight(Convert.ToSingle(TB_Weight.Text)).ToString("F", en))
 
@@ -87,12 +87,12 @@ Public Class AddNewUser
 
             ' No connection chosen yet: cable, single user, no BLE device.
             .Add("MeterNo", My.Settings.SMeter.ToString)
-            .Add("MeterUserNo", "'0'")
-            .Add("ConWay", "'0'")
+            .Add("MeterUserNo", "0")
+            .Add("ConWay", "0")
             .Add("MeterComPort", "0")
-            .Add("MeterBLEMAC", "'000000000000'")
+            .Add("MeterBLEMAC", "000000000000")
             For i As Integer = 1 To 7
-                .Add("SlotTime" & i, "'" & My.Settings("SlotTime" & i).ToString & "'")
+                .Add("SlotTime" & i, My.Settings("SlotTime" & i).ToString)
             Next
         End With
 
@@ -107,7 +107,7 @@ Public Class AddNewUser
             MessageBox.Show(MainForm.Default.rm.GetString("Msg_UserIDExist"), MainForm.APP_Title) : Return
         End If
         If Check_Value(TB_Height) = False Then TB_Height.Focus() : Return
-        If TB_Height1.Visible AndAlso Check_Value(TB_Height1) = False Then TB_Height1.Focus() : Return
+        If My.Settings.SHeightUnit = &H400 AndAlso Check_Value(TB_Height1) = False Then TB_Height1.Focus() : Return
         If Check_Value(TB_Weight) = False Then TB_Weight.Focus() : Return
 
         If PublicFunction.AddUserProfile(getUserProfileParameters()) Then

@@ -134,6 +134,17 @@ Module PublicFunction
     End Function
 
     ''' <summary>
+    ''' Stores a new profile from Name/Value rows of plain values; columns not named keep their
+    ''' defaults.
+    ''' </summary>
+    Public Function AddUserProfile(ByVal parameters As DataTable) As Boolean
+        Dim names() As String = parameters.Rows.Cast(Of DataRow)().Select(Function(r) r("Name").ToString).ToArray
+        Dim marks() As String = names.Select(Function(n) "?").ToArray
+        Return ExecPar("INSERT INTO UserProfile (" & String.Join(", ", names) & ") VALUES (" & String.Join(", ", marks) & ")",
+                       parameters.Rows.Cast(Of DataRow)().Select(Function(r) r("Value")).ToArray) = 1
+    End Function
+
+    ''' <summary>
     ''' Stores the meter, meter user and connection chosen for the current profile: the port for a
     ''' cable, the MAC address for Bluetooth.
     ''' </summary>
