@@ -68,7 +68,7 @@ Public Class DeleteUser
         Next
 
         gvUserID.DataSource = dt
-        gvUserID.AutoGenerateColumns = False
+        ' Columns are generated on every fill: Mono drops the generated ones when the data source changes.
 
 
         With gvUserID

@@ -76,6 +76,7 @@ Partial Class SoftwareSet
         '
         'DGV_personal
         '
+        Me.DGV_personal.AllowUserToAddRows = False
         Me.DGV_personal.AllowUserToResizeColumns = False
         Me.DGV_personal.AllowUserToResizeRows = False
         Me.DGV_personal.BackgroundColor = System.Drawing.Color.White
