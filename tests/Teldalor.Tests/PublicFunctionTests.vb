@@ -24,12 +24,13 @@ Public Class DatabaseTests
     Public Sub Dispose() Implements IDisposable.Dispose
         Directory.SetCurrentDirectory(oldDir)
         Directory.Delete(tempDir, True)
+        Global.Teldalor.My.MySettings.Default.Reload()
     End Sub
 
     ''' <summary>
     ''' A complete profile row, as the add-user dialog will store one.
     ''' </summary>
-    Private Shared Function AddUser(ByVal userID As String) As DataRow
+    Friend Shared Function AddUser(ByVal userID As String) As DataRow
         Call New DBAccess_OleDB(Path.Combine("TeldalorData", "Result.teldalor")).ExecuteCmd(
             "INSERT INTO UserProfile (UserID, UserName, Birthday, Gender, Height, Weight, LanguageNo, HeightUnit, WeightUnit, GlucoseUnit, KetoneUnit, CHOLUnit, UAUnit, LactateUnit, HbUnit, HCTUnit, BPUnit, IRTUnit, MeterNo, MeterUserNo, ConWay, MeterComPort, MeterBLEMAC, SlotTime1, SlotTime2, SlotTime3, SlotTime4, SlotTime5, SlotTime6, SlotTime7, " &
             "GlucoseLower, GlucoseUpper, KetoneLower, KetoneUpper, CHOLLower, CHOLUpper, UALower, UAUpper, LactateLower, LactateUpper, HbLower, HbUpper, HCTLower, HCTUpper, IRTLower, IRTUpper, SysLower, SysUpper, DiaLower, DiaUpper, PulseLower, PulseUpper) " &
@@ -133,6 +134,7 @@ End Class
 ''' Conversions, slot rule and report statistics, in the user's units from My.Settings.
 ''' </summary>
 Public Class ConversionTests
+    Implements IDisposable
 
     Private ReadOnly settings As Global.Teldalor.My.MySettings = Global.Teldalor.My.MySettings.Default
 
@@ -141,6 +143,10 @@ Public Class ConversionTests
         settings.GlucoseUnit = 1
         settings.SHeightUnit = &H200
         settings.SWeightUnit = &H800
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        settings.Reload()
     End Sub
 
     <Fact>
