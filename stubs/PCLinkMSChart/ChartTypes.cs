@@ -7,6 +7,7 @@ namespace PCLinkMSChart
 {
     /// <summary>
     /// The parameter a chart shows. The numbers are the ones the callers cast (0 Glucose to 6 Hemoglobin).
+    /// Para_BP readings carry systolic, diastolic and pulse as slots 0, 1 and 2.
     /// </summary>
     public enum LTParaEnum
     {
@@ -18,6 +19,7 @@ namespace PCLinkMSChart
         Hematocrit = 5,
         Hemoglobin = 6,
         Para_Thermo = 7,
+        Para_BP = 8,
     }
 
     /// <summary>
@@ -32,6 +34,8 @@ namespace PCLinkMSChart
         g_dL = 4,
         Celsius = 5,
         Fahrenheit = 6,
+        mmHg = 7,
+        kPa = 8,
     }
 
     /// <summary>
@@ -81,8 +85,9 @@ namespace PCLinkMSChart
     /// <summary>
     /// One reading in a chart's Para1DataList. Value is in the parameter's base unit, the unit the target band
     /// is given in too: mg/dL for Glucose, Cholesterol and UricAcid; mmol/L for Ketone and Lactate; % for
-    /// Hematocrit; g/dL for Hemoglobin; degrees Celsius for Para_Thermo. The chart converts both to the unit
-    /// ExeQuery asks for. Slot is the meal flag (0 Gen, 1 AC, 2 PC); Status is the measured status, where 1 is
+    /// Hematocrit; g/dL for Hemoglobin; degrees Celsius for Para_Thermo; mmHg (pulse: beats a minute) for Para_BP.
+    /// The chart converts both to the unit ExeQuery asks for. Slot is the meal flag (0 Gen, 1 AC, 2 PC), for
+    /// Para_BP the series (0 systolic, 1 diastolic, 2 pulse); Status is the measured status, where 1 is
     /// Lo and 2 is Hi (drawn at the bottom or top edge, Value unused) and any other code is a plain value.
     /// </summary>
     public class ChartRecord

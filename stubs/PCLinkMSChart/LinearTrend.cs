@@ -45,9 +45,11 @@ namespace PCLinkMSChart
             var x = new double[readings.Count];
             foreach (var day in Enumerable.Range(0, readings.Count).GroupBy(i => readings[i].MeasureTime.Date))
             {
-                int places = Math.Max(Para1MaxRecordCountByDate, day.Count()), k = 0;
+                // Readings taken at the same time (a blood pressure's three values) share their place.
+                var times = day.Select(i => readings[i].MeasureTime).Distinct().ToList();
+                int places = Math.Max(Para1MaxRecordCountByDate, times.Count);
                 foreach (int i in day)
-                    x[i] = XDate.DateTimeToXLDate(day.Key) + (k++ + 0.5) / places;
+                    x[i] = XDate.DateTimeToXLDate(day.Key) + (times.IndexOf(readings[i].MeasureTime) + 0.5) / places;
             }
             return x;
         }

@@ -127,16 +127,18 @@ namespace PCLinkMSChart
         /// <summary>Adds what the chart draws beside the readings (averages), from the plain values.</summary>
         protected virtual void AddExtras(GraphPane pane, IList<ChartRecord> readings, double[] x, double[] y) { }
 
-        protected string Format(double value) => value.ToString(Unit == MPUnitEnum.mg_dL || Unit == MPUnitEnum.umol_L || Unit == MPUnitEnum.Percent ? "F0" : "F1") + " " + UnitName;
+        protected string Format(double value) => value.ToString(Unit == MPUnitEnum.mg_dL || Unit == MPUnitEnum.umol_L || Unit == MPUnitEnum.Percent || Unit == MPUnitEnum.mmHg ? "F0" : "F1") + " " + UnitName;
 
         protected string PointText(ChartRecord reading, string text) =>
             reading.MeasureTime.ToString(DateFormat) + " " + reading.MeasureTime.ToString(TimeFormat) + "  " + text;
 
-        /// <summary>Base unit to the unit asked for (mg/dL to mmol/L or umol/L, Celsius to Fahrenheit).</summary>
-        protected double Convert(double value)
+        /// <summary>Base unit to the unit asked for (mg/dL to mmol/L or umol/L, Celsius to Fahrenheit, mmHg to
+        /// kPa except the pulse in slot 2).</summary>
+        protected double Convert(double value, int slot = 0)
         {
             switch (Unit)
             {
+                case MPUnitEnum.kPa when slot != 2: return value / 7.50062;
                 case MPUnitEnum.mmol_L when para == LTParaEnum.Glucose: return value / 18.0;
                 case MPUnitEnum.mmol_L when para == LTParaEnum.Cholesterol: return value / 38.67;
                 case MPUnitEnum.mmol_L when para == LTParaEnum.UricAcid: return value / 16.81;
@@ -167,7 +169,7 @@ namespace PCLinkMSChart
                 var points = new PointPairList();
                 foreach (int i in group)
                 {
-                    double y = Convert(readings[i].Value);
+                    double y = Convert(readings[i].Value, readings[i].Slot);
                     values.Add(y);
                     points.Add(x[i], y, PointText(readings[i], Format(y)));
                 }
@@ -178,7 +180,7 @@ namespace PCLinkMSChart
                 curve.Line.IsVisible = JoinPoints;
                 if (!ShowPoints && !JoinPoints) curve.Label.IsVisible = false;
             }
-            AddExtras(pane, plain.Select(i => readings[i]).ToList(), plain.Select(i => x[i]).ToArray(), plain.Select(i => Convert(readings[i].Value)).ToArray());
+            AddExtras(pane, plain.Select(i => readings[i]).ToList(), plain.Select(i => x[i]).ToArray(), plain.Select(i => Convert(readings[i].Value, readings[i].Slot)).ToArray());
 
             bool band = !string.IsNullOrEmpty(p1Para) && targetHigh > targetLow;
             double low = Convert(targetLow), high = Convert(targetHigh);
