@@ -60,9 +60,6 @@ Public Class BPChartScatter
         Dim bpOutput As stTOchart = New Record2CarolChart().setSource2BP(MResultData)
         Dim BP_Unit As String = getUserSetting_Unit_Name(7)
         Dim BP_Para As String = MainForm.rm.GetString("BP")
-        ' A setting of 32 selects mmHg; any other value charts in kPa. The pulse stays in beats
-        ' a minute.
-        Dim Unit As MPUnitEnum = If(My.Settings.SBPUnit = 32, MPUnitEnum.mmHg, MPUnitEnum.kPa)
         Dim Chart As TrendChart
 
         Select Case Condition.BpChartGroupComboBox1.ComboBox1.SelectedIndex
@@ -82,18 +79,18 @@ Public Class BPChartScatter
                 End If
                 Dim BPAll As New LinearTrend(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
                 BPAll.Para1MaxRecordCountByDate = bpOutput.i1DayMaxCount
-                BPAll.ExeQuery(LTParaEnum.Para_BP, SDate, EDate, Unit, BP_Unit, True)
+                BPAll.ExeQuery(LTParaEnum.Para_BP, SDate, EDate, MPUnitEnum.mmHg, BP_Unit, True)
                 Chart = BPAll
             Case 1
                 ' No average line: it would mix systolic, diastolic and pulse.
                 Dim BPByTime As New LinearTrendByTime(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
-                BPByTime.ExeQuery(LTParaEnum.Para_BP, Unit, BP_Unit, True, False)
+                BPByTime.ExeQuery(LTParaEnum.Para_BP, MPUnitEnum.mmHg, BP_Unit, True, False)
                 Chart = BPByTime
             Case 2
                 ' WeekDay_2 through WeekDay_7, then WeekDay_1: Monday first.
                 Dim BPByWeek As New LinearTrendByWeek(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
                 BPByWeek.setWeekList = {2, 3, 4, 5, 6, 7, 1}.Select(Function(d) MainForm.rm.GetString("WeekDay_" & d)).ToList()
-                BPByWeek.ExeQuery(LTParaEnum.Para_BP, Unit, BP_Unit, True, False)
+                BPByWeek.ExeQuery(LTParaEnum.Para_BP, MPUnitEnum.mmHg, BP_Unit, True, False)
                 Chart = BPByWeek
             Case Else
                 Return Nothing

@@ -1,6 +1,6 @@
 Imports System.Globalization
 Imports PCLinkMSChart
-Imports TeldaLor.BLE_PcLink.Meter.Record
+Imports MeasureType = Teldalor.GetDBData.MeasureType
 
 Namespace MeterRecord
 
@@ -21,21 +21,32 @@ Namespace MeterRecord
 
         ''' <summary>
         ''' Glucose-meter rows (PParasType 0 and 3): one reading of the analyte PParasSubType names, in
-        ''' slot PMeterSlotType with status PMeasuredStatus, plus a hematocrit reading when one was merged
-        ''' into the row (SMPType 6, SMeasuredStatus not 3). Rows of an unknown analyte are left out.
+        ''' slot PMeterSlotType with status PMeasuredStatus, plus the reading merged into the row as its
+        ''' second value (SMPType, SValue1) unless SMeasuredStatus is 3. The parameter's number is the
+        ''' analyte's measure ID, as the chart pages cast it; analytes with no measure ID are left out.
         ''' </summary>
         Public Function setSource2MP(ByVal dt As DataTable) As stTOchart
             Dim list As New List(Of ChartRecord)
             For Each dr As DataRow In dt.Rows
-                Dim para As LTParaEnum
-                If Not Para2Chart(Convert.ToInt32(dr("PParasSubType")), para) Then Continue For
-                list.Add(New ChartRecord(MeasureTime(dr), para, Convert.ToDouble(dr("PValue1")), Convert.ToInt32(dr("PMeterSlotType")), Convert.ToInt32(dr("PMeasuredStatus"))))
-                If Convert.ToInt32(dr("SMPType")) = BloodParameter2.HCT AndAlso Convert.ToInt32(dr("SMeasuredStatus")) <> 3 Then
-                    list.Add(New ChartRecord(MeasureTime(dr), LTParaEnum.Hematocrit, Convert.ToDouble(dr("SValue1")), Convert.ToInt32(dr("PMeterSlotType")), Convert.ToInt32(dr("SMeasuredStatus"))))
-                End If
+                addMP(list, dr, dr("PParasSubType"), dr("PValue1"), dr("PMeasuredStatus"))
+                If Convert.ToInt32(dr("SMeasuredStatus")) <> 3 Then addMP(list, dr, dr("SMPType"), dr("SValue1"), dr("SMeasuredStatus"))
             Next
             Return toChart(list)
         End Function
+
+        ''' <summary>
+        ''' Meters send glucose and CHOL in mg/dL and HCT in %, but UA, ketone, lactate and Hb in tenths
+        ''' of their base unit, as MP_Value reads them.
+        ''' </summary>
+        Private Sub addMP(ByVal list As List(Of ChartRecord), ByVal dr As DataRow, ByVal subType As Object, ByVal value As Object, ByVal status As Object)
+            For measure As Integer = MeasureType.Glucose To MeasureType.HCT
+                If DB_MP_Convert2_DLL(measure) = Convert.ToInt32(subType) Then
+                    Dim v As Double = Convert.ToDouble(value)
+                    If measure = MeasureType.UA OrElse measure = MeasureType.Ketone OrElse measure = MeasureType.Lactate OrElse measure = MeasureType.Hb Then v = v / 10
+                    list.Add(New ChartRecord(MeasureTime(dr), CType(measure, LTParaEnum), v, Convert.ToInt32(dr("PMeterSlotType")), Convert.ToInt32(status)))
+                End If
+            Next
+        End Sub
 
         ''' <summary>
         ''' Blood pressure rows (PParasType 1): three Para_BP readings each, systolic (PValue1), diastolic
@@ -60,23 +71,6 @@ Namespace MeterRecord
                 list.Add(New ChartRecord(MeasureTime(dr), LTParaEnum.Para_Thermo, Convert.ToDouble(dr("PValue1")) / 10, Convert.ToInt32(dr("PMeterSlotType")), Convert.ToInt32(dr("PMeasuredStatus"))))
             Next
             Return toChart(list)
-        End Function
-
-        ''' <summary>
-        ''' The chart parameter of a meter analyte code (BloodParameter2); False for a code no chart shows.
-        ''' </summary>
-        Private Function Para2Chart(ByVal subType As Integer, ByRef para As LTParaEnum) As Boolean
-            Select Case subType
-                Case BloodParameter2.Glucose : para = LTParaEnum.Glucose
-                Case BloodParameter2.HCT : para = LTParaEnum.Hematocrit
-                Case BloodParameter2.Ketone : para = LTParaEnum.Ketone
-                Case BloodParameter2.UA : para = LTParaEnum.UricAcid
-                Case BloodParameter2.CHOL : para = LTParaEnum.Cholesterol
-                Case BloodParameter2.HB : para = LTParaEnum.Hemoglobin
-                Case BloodParameter2.Lactate : para = LTParaEnum.Lactate
-                Case Else : Return False
-            End Select
-            Return True
         End Function
 
         Private Function MeasureTime(ByVal dr As DataRow) As DateTime

@@ -35,7 +35,6 @@ namespace PCLinkMSChart
         Celsius = 5,
         Fahrenheit = 6,
         mmHg = 7,
-        kPa = 8,
     }
 
     /// <summary>
@@ -83,11 +82,11 @@ namespace PCLinkMSChart
     }
 
     /// <summary>
-    /// One reading in a chart's Para1DataList. Value is in the parameter's base unit, the unit the target band
-    /// is given in too: mg/dL for Glucose, Cholesterol and UricAcid; mmol/L for Ketone and Lactate; % for
-    /// Hematocrit; g/dL for Hemoglobin; degrees Celsius for Para_Thermo; mmHg (pulse: beats a minute) for Para_BP.
-    /// The chart converts both to the unit ExeQuery asks for. Slot is the meal flag (0 Gen, 1 AC, 2 PC), for
-    /// Para_BP the series (0 systolic, 1 diastolic, 2 pulse); Status is the measured status, where 1 is
+    /// One reading in a chart's Para1DataList. Value is in the parameter's base unit: mg/dL for Glucose,
+    /// Cholesterol and UricAcid; mmol/L for Ketone and Lactate; % for Hematocrit; g/dL for Hemoglobin; degrees
+    /// Celsius for Para_Thermo; mmHg (pulse: beats a minute) for Para_BP. The chart converts it to the unit
+    /// ExeQuery asks for. Slot is the meal flag (0 Gen, 1 AC, 2 PC), for Para_BP the series (0 systolic,
+    /// 1 diastolic, 2 pulse); Status is the measured status, where 1 is
     /// Lo and 2 is Hi (drawn at the bottom or top edge, Value unused) and any other code is a plain value.
     /// </summary>
     public class ChartRecord

@@ -83,7 +83,7 @@ namespace PCLinkMSChart
         /// <summary>The parameter name: the chart's title. The target band is drawn only once it is set.</summary>
         public string setShowP1Para { set => p1Para = value; }
 
-        /// <summary>Target band in the base unit of the readings; low = high = 0 draws none.</summary>
+        /// <summary>Target band in the unit ExeQuery shows; low = high = 0 draws none.</summary>
         public void setPara1TargetRange(float low, float high, string label)
         {
             targetLow = low;
@@ -127,18 +127,16 @@ namespace PCLinkMSChart
         /// <summary>Adds what the chart draws beside the readings (averages), from the plain values.</summary>
         protected virtual void AddExtras(GraphPane pane, IList<ChartRecord> readings, double[] x, double[] y) { }
 
-        protected string Format(double value) => value.ToString(Unit == MPUnitEnum.mg_dL || Unit == MPUnitEnum.umol_L || Unit == MPUnitEnum.Percent || Unit == MPUnitEnum.mmHg ? "F0" : "F1") + " " + UnitName;
+        protected string Format(double value) => value.ToString(Unit == MPUnitEnum.mg_dL || Unit == MPUnitEnum.umol_L || Unit == MPUnitEnum.mmHg ? "F0" : "F1") + " " + UnitName;
 
         protected string PointText(ChartRecord reading, string text) =>
             reading.MeasureTime.ToString(DateFormat) + " " + reading.MeasureTime.ToString(TimeFormat) + "  " + text;
 
-        /// <summary>Base unit to the unit asked for (mg/dL to mmol/L or umol/L, Celsius to Fahrenheit, mmHg to
-        /// kPa except the pulse in slot 2).</summary>
-        protected double Convert(double value, int slot = 0)
+        /// <summary>Base unit to the unit asked for (mg/dL to mmol/L or umol/L, Celsius to Fahrenheit).</summary>
+        protected double Convert(double value)
         {
             switch (Unit)
             {
-                case MPUnitEnum.kPa when slot != 2: return value / 7.50062;
                 case MPUnitEnum.mmol_L when para == LTParaEnum.Glucose: return value / 18.0;
                 case MPUnitEnum.mmol_L when para == LTParaEnum.Cholesterol: return value / 38.67;
                 case MPUnitEnum.mmol_L when para == LTParaEnum.UricAcid: return value / 16.81;
@@ -169,7 +167,7 @@ namespace PCLinkMSChart
                 var points = new PointPairList();
                 foreach (int i in group)
                 {
-                    double y = Convert(readings[i].Value, readings[i].Slot);
+                    double y = Convert(readings[i].Value);
                     values.Add(y);
                     points.Add(x[i], y, PointText(readings[i], Format(y)));
                 }
@@ -180,10 +178,10 @@ namespace PCLinkMSChart
                 curve.Line.IsVisible = JoinPoints;
                 if (!ShowPoints && !JoinPoints) curve.Label.IsVisible = false;
             }
-            AddExtras(pane, plain.Select(i => readings[i]).ToList(), plain.Select(i => x[i]).ToArray(), plain.Select(i => Convert(readings[i].Value, readings[i].Slot)).ToArray());
+            AddExtras(pane, plain.Select(i => readings[i]).ToList(), plain.Select(i => x[i]).ToArray(), plain.Select(i => Convert(readings[i].Value)).ToArray());
 
             bool band = !string.IsNullOrEmpty(p1Para) && targetHigh > targetLow;
-            double low = Convert(targetLow), high = Convert(targetHigh);
+            double low = targetLow, high = targetHigh;
             if (band) values.AddRange(new[] { low, high });
             double min = values.Count > 0 ? values.Min() : 0, max = values.Count > 0 ? values.Max() : 1;
             double pad = max > min ? (max - min) * 0.1 : Math.Max(Math.Abs(max) * 0.1, 1);
