@@ -83,7 +83,7 @@ namespace PCLinkMSChart
         /// <summary>The parameter name: the chart's title. The target band is drawn only once it is set.</summary>
         public string setShowP1Para { set => p1Para = value; }
 
-        /// <summary>Target band in the base unit of the readings; low = high = 0 draws none.</summary>
+        /// <summary>Target band in the unit ExeQuery shows; low = high = 0 draws none.</summary>
         public void setPara1TargetRange(float low, float high, string label)
         {
             targetLow = low;
@@ -127,7 +127,7 @@ namespace PCLinkMSChart
         /// <summary>Adds what the chart draws beside the readings (averages), from the plain values.</summary>
         protected virtual void AddExtras(GraphPane pane, IList<ChartRecord> readings, double[] x, double[] y) { }
 
-        protected string Format(double value) => value.ToString(Unit == MPUnitEnum.mg_dL || Unit == MPUnitEnum.umol_L || Unit == MPUnitEnum.Percent ? "F0" : "F1") + " " + UnitName;
+        protected string Format(double value) => value.ToString(Unit == MPUnitEnum.mg_dL || Unit == MPUnitEnum.umol_L || Unit == MPUnitEnum.mmHg ? "F0" : "F1") + " " + UnitName;
 
         protected string PointText(ChartRecord reading, string text) =>
             reading.MeasureTime.ToString(DateFormat) + " " + reading.MeasureTime.ToString(TimeFormat) + "  " + text;
@@ -181,7 +181,7 @@ namespace PCLinkMSChart
             AddExtras(pane, plain.Select(i => readings[i]).ToList(), plain.Select(i => x[i]).ToArray(), plain.Select(i => Convert(readings[i].Value)).ToArray());
 
             bool band = !string.IsNullOrEmpty(p1Para) && targetHigh > targetLow;
-            double low = Convert(targetLow), high = Convert(targetHigh);
+            double low = targetLow, high = targetHigh;
             if (band) values.AddRange(new[] { low, high });
             double min = values.Count > 0 ? values.Min() : 0, max = values.Count > 0 ? values.Max() : 1;
             double pad = max > min ? (max - min) * 0.1 : Math.Max(Math.Abs(max) * 0.1, 1);
