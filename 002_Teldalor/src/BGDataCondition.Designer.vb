@@ -135,6 +135,7 @@ Partial Class BGDataCondition
         Me.Controls.Add(Me.Label4)
         Me.Controls.Add(Me.ChartGroupComboBox1)
         Me.Font = New System.Drawing.Font("Arial", 9.75!)
+        Me.ForeColor = System.Drawing.Color.FromArgb(CType(CType(66, Byte), Integer), CType(CType(66, Byte), Integer), CType(CType(66, Byte), Integer))
         Me.Name = "BGDataCondition"
         Me.Size = New System.Drawing.Size(580, 107)
         Me.ResumeLayout(False)

@@ -152,6 +152,7 @@ Partial Class BPDataCondition
         Me.Controls.Add(Me.Label5)
         Me.Controls.Add(Me.BpChartGroupComboBox1)
         Me.Font = New System.Drawing.Font("Arial", 9.75!)
+        Me.ForeColor = System.Drawing.Color.FromArgb(CType(CType(66, Byte), Integer), CType(CType(66, Byte), Integer), CType(CType(66, Byte), Integer))
         Me.Name = "BPDataCondition"
         Me.Size = New System.Drawing.Size(580, 107)
         Me.ResumeLayout(False)
