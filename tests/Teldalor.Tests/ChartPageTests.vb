@@ -11,6 +11,7 @@ Public Class ChartPageTests
     Implements IDisposable
 
     Private ReadOnly database As New DatabaseTests()
+    Private ReadOnly host As New Form
     Private ReadOnly other As String
 
     Public Sub New()
@@ -22,9 +23,11 @@ Public Class ChartPageTests
         Global.Teldalor.My.MyProject.Forms.MainForm.rm = MainForm.Default.rm
         other = DatabaseTests.AddUser("C2")("UserNo").ToString
         PublicFunction.dr_Now_UserProfile = DatabaseTests.AddUser("C1")
+        host.Show()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        host.Dispose()
         database.Dispose()
     End Sub
 
@@ -53,13 +56,21 @@ Public Class ChartPageTests
         Return chart
     End Function
 
+    ''' <summary>
+    ''' Puts the page on a window, as MainForm does, so its Load runs the first query, then draws the
+    ''' date, time-of-day and weekday charts.
+    ''' </summary>
+    Private Function Shown(ByVal page As UserControl, ByVal kinds As ComboBox) As TrendChart()
+        host.Controls.Add(page)
+        Dim charts() As TrendChart = {Draw(page, kinds, 0), Draw(page, kinds, 1), Draw(page, kinds, 2)}
+        Assert.Equal({GetType(LinearTrend), GetType(LinearTrendByTime), GetType(LinearTrendByWeek)}, charts.Select(Function(c) c.GetType()))
+        Return charts
+    End Function
+
     Private Shared Function Points(ByVal chart As TrendChart) As String()
         Return chart.Para1DataList.Select(Function(r) String.Format(CultureInfo.InvariantCulture, "{0:yyyy-MM-dd HH:mm} {1:D} {2} {3} {4}", r.MeasureTime, r.Para, r.Value, r.Slot, r.Status)).ToArray()
     End Function
 
-    ''' <summary>
-    ''' Loading the page (as MainForm shows it) draws the first chart; the others follow the kind chosen.
-    ''' </summary>
     <Fact>
     Public Sub GlucoseChartDrawsTheUsersReadingsOfTheChosenParameter()
         Store(Nothing, "2024/02/27", "07:10", "0", "0", "98", "0", "0", "0", "0", "6", "42", "0")
@@ -70,18 +81,14 @@ Public Class ChartPageTests
         Store(other, "2024/02/28", "09:00", "0", "0", "140", "0", "0", "0", "0", "0", "0", "3")
         Dim page As New BGChartScatter()
         Dim kinds As ComboBox = page.BgDataCondition1.ChartGroupComboBox1.ComboBox1
-        Using f As New Form
-            f.Controls.Add(page)
-            f.Show()
-            ' Glucose (0) with the HCT (6) merged into a row, in mg/dL; a Hi reading has no value.
-            ' Slot 3 and the other user's readings are left out.
-            Assert.Equal({"2024-02-27 07:10 0 98 0 0", "2024-02-27 07:10 6 42 0 0", "2024-02-27 12:40 0 0 2 2", "2024-02-28 08:00 0 120 1 0"}, Points(Draw(page, kinds, 1)))
-            Assert.IsType(Of LinearTrendByWeek)(Draw(page, kinds, 2))
-            Assert.Equal(2, CType(Draw(page, kinds, 0), LinearTrend).Para1MaxRecordCountByDate)
-            ' Ketone (1) is stored in tenths of a mmol/L.
-            page.BgDataCondition1.cb_MP_Type.SelectedValue = 1
-            Assert.Equal({"2024-02-28 07:05 1 0.6 0 0"}, Points(Draw(page, kinds, 0)))
-        End Using
+        Dim charts() As TrendChart = Shown(page, kinds)
+        ' Glucose (0) with the HCT (6) merged into a row, in mg/dL; a Hi reading has no value. Slot 3
+        ' and the other user's readings are left out.
+        Assert.Equal({"2024-02-27 07:10 0 98 0 0", "2024-02-27 07:10 6 42 0 0", "2024-02-27 12:40 0 0 2 2", "2024-02-28 08:00 0 120 1 0"}, Points(charts(1)))
+        Assert.Equal(2, CType(charts(0), LinearTrend).Para1MaxRecordCountByDate)
+        ' Ketone (1) is stored in tenths of a mmol/L.
+        page.BgDataCondition1.cb_MP_Type.SelectedValue = 1
+        Assert.Equal({"2024-02-28 07:05 1 0.6 0 0"}, Points(Draw(page, kinds, 0)))
     End Sub
 
     <Fact>
@@ -90,17 +97,10 @@ Public Class ChartPageTests
         Store(Nothing, "2024/02/27", "20:15", "1", "0", "118", "76", "64", "0", "3", "0", "0", "3")
         Store(Nothing, "2024/02/28", "07:40", "0", "0", "98", "0", "0", "0", "0", "0", "0", "3")
         Dim page As New BPChartScatter()
-        Dim kinds As ComboBox = page.BPDataCondition1.BpChartGroupComboBox1.ComboBox1
-        Using f As New Form
-            f.Controls.Add(page)
-            f.Show()
-            Dim byDate As LinearTrend = Draw(page, kinds, 0)
-            Assert.Equal({"2024-02-27 07:35 8 131 0 3", "2024-02-27 07:35 8 84 1 3", "2024-02-27 07:35 8 72 2 3",
-                          "2024-02-27 20:15 8 118 0 3", "2024-02-27 20:15 8 76 1 3", "2024-02-27 20:15 8 64 2 3"}, Points(byDate))
-            Assert.Equal(2, byDate.Para1MaxRecordCountByDate)
-            Assert.IsType(Of LinearTrendByTime)(Draw(page, kinds, 1))
-            Assert.IsType(Of LinearTrendByWeek)(Draw(page, kinds, 2))
-        End Using
+        Dim charts() As TrendChart = Shown(page, page.BPDataCondition1.BpChartGroupComboBox1.ComboBox1)
+        Assert.Equal({"2024-02-27 07:35 8 131 0 3", "2024-02-27 07:35 8 84 1 3", "2024-02-27 07:35 8 72 2 3",
+                      "2024-02-27 20:15 8 118 0 3", "2024-02-27 20:15 8 76 1 3", "2024-02-27 20:15 8 64 2 3"}, Points(charts(2)))
+        Assert.Equal(2, CType(charts(0), LinearTrend).Para1MaxRecordCountByDate)
     End Sub
 
     <Fact>
@@ -108,14 +108,8 @@ Public Class ChartPageTests
         Store(Nothing, "2024/02/27", "07:35", "2", "0", "366", "215", "0", "0", "0", "0", "0", "3")
         Store(Nothing, "2024/02/28", "21:00", "2", "0", "381", "220", "0", "0", "0", "0", "0", "3")
         Dim page As New ThermoChartScatter()
-        Dim kinds As ComboBox = page.ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1
-        Using f As New Form
-            f.Controls.Add(page)
-            f.Show()
-            Assert.Equal({"2024-02-27 07:35 7 36.6 0 0", "2024-02-28 21:00 7 38.1 0 0"}, Points(Draw(page, kinds, 1)))
-            Assert.IsType(Of LinearTrend)(Draw(page, kinds, 0))
-            Assert.IsType(Of LinearTrendByWeek)(Draw(page, kinds, 2))
-        End Using
+        Dim charts() As TrendChart = Shown(page, page.ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1)
+        Assert.Equal({"2024-02-27 07:35 7 36.6 0 0", "2024-02-28 21:00 7 38.1 0 0"}, Points(charts(1)))
     End Sub
 
 End Class
