@@ -43,12 +43,12 @@ Public Class BPPrintReport
     End Function
 
     ''' <summary>
-    ''' The chart's readings, parameter and unit: blood pressure (systolic, diastolic and pulse) as
-    ''' the parameter 5 and unit 3 of BGPrintReport's blood pressure case.
+    ''' The chart's readings, parameter and unit: blood pressure (systolic, diastolic and pulse) in
+    ''' mmHg, as BPChartScatter charts it.
     ''' </summary>
     Protected Overridable Function getChartData(ByVal dt As DataTable, ByRef para As LTParaEnum, ByRef unit As MPUnitEnum) As stTOchart
-        para = CType(5, LTParaEnum)
-        unit = CType(3, MPUnitEnum)
+        para = LTParaEnum.Para_BP
+        unit = MPUnitEnum.mmHg
         Return R2CC.setSource2BP(dt)
     End Function
 
@@ -142,7 +142,8 @@ Public Class BPPrintReport
                 folChart.ExeQuery(para, SDate, EDate, unit, sUnit, True)
             Else
                 folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
-                folChart.ExeQuery(para, unit, sUnit, True, True)
+                ' No average of blood pressure: it would mix systolic, diastolic and pulse.
+                folChart.ExeQuery(para, unit, sUnit, True, para <> LTParaEnum.Para_BP)
             End If
             folChart.showChart()
             Return folChart.getImage
