@@ -27,21 +27,7 @@ Public Class BPChartScatter
         End If
         Cursor = Cursors.WaitCursor
 
-        Dim QueryString As String = " where UserNo = " & dr_Now_UserProfile.Item("UserNo").ToString & " and PParasType = " & 1
-        If Convert.ToInt16(BPDataCondition1.CB_DataRange.SelectedValue) <> 99 Then
-            QueryString = QueryString _
-            & " and MDate >= '" & DateTime2String_Date(BPDataCondition1.DTP_BGFrom.Value.Date) & "'" _
-            & " and MDate <= '" & DateTime2String_Date(BPDataCondition1.DTP_BGTo.Value.Date) & "'"
-        End If
-        ' Time index 0 means no time-of-day filter; otherwise whole minutes, inclusive at both ends.
-        If BPDataCondition1.CB_TimeRange.SelectedIndex <> 0 Then
-            QueryString = QueryString _
-            & " and MTime >= '" & BPDataCondition1.DateTimePicker1.Value.ToString("HH:mm") _
-            & "' and MTime <= '" & BPDataCondition1.DateTimePicker2.Value.ToString("HH:mm") & "'"
-        End If
-        QueryString = QueryString & " and PMeterSlotType != " & 3 & " Order by MDate Asc,MTime Asc"
-
-        Dim Chart As TrendChart = getChart(findData_MResult(QueryString), BPDataCondition1)
+        Dim Chart As TrendChart = getChart(BPDataCondition1.findData(1, "MDate Asc,MTime Asc"), BPDataCondition1)
         ' Each query replaces the previous chart.
         panel1.Controls.Clear()
         If Chart IsNot Nothing Then

@@ -42,4 +42,25 @@ Public Class BPDataCondition
         DateTimePicker2.Enabled = (CB_TimeRange.SelectedIndex <> 0)
     End Sub
 
+
+    ''' <summary>
+    ''' The current user's readings of one type under this bar's date and time range, slot 3 left
+    ''' out, in the given order. Time index 0 is the whole day; otherwise both whole-minute bounds
+    ''' are inclusive.
+    ''' </summary>
+    Friend Function findData(ByVal iParasType As Integer, ByVal sOrder As String) As DataTable
+        Dim sWhere As String = " where UserNo = ? and PParasType = ?"
+        Dim values As New List(Of Object) From {Convert.ToInt32(dr_Now_UserProfile.Item("UserNo")), iParasType}
+        If Convert.ToInt16(CB_DataRange.SelectedValue) <> 99 Then
+            sWhere &= " and MDate >= ? and MDate <= ?"
+            values.Add(DateTime2String_Date(DTP_BGFrom.Value.Date))
+            values.Add(DateTime2String_Date(DTP_BGTo.Value.Date))
+        End If
+        If CB_TimeRange.SelectedIndex <> 0 Then
+            sWhere &= " and MTime >= ? and MTime <= ?"
+            values.Add(DateTime2String_Time(DateTimePicker1.Value))
+            values.Add(DateTime2String_Time(DateTimePicker2.Value))
+        End If
+        Return findData_MResult(sWhere & " and PMeterSlotType <> 3 Order by " & sOrder, values.ToArray)
+    End Function
 End Class

@@ -78,20 +78,7 @@ Public Class BPDataList
         addValueColumns()
         DataGridView1.Columns.Add("MR_Note", MainForm.Default.rm.GetString("Note"))
 
-        Dim sSqlQueryString As String = " where UserNo = " & dr_Now_UserProfile.Item("UserNo").ToString & " and PParasType = " & iParasType
-        If Convert.ToInt16(BpDataCondition1.CB_DataRange.SelectedValue) <> 99 Then
-            sSqlQueryString &= " and MDate >= '" & DateTime2String_Date(BpDataCondition1.DTP_BGFrom.Value.Date) &
-                "' and MDate <= '" & DateTime2String_Date(BpDataCondition1.DTP_BGTo.Value.Date) & "'"
-        End If
-        ' Time index 0 is the whole day; otherwise both whole-minute bounds are inclusive.
-        If BpDataCondition1.CB_TimeRange.SelectedIndex <> 0 Then
-            sSqlQueryString &= " and MTime >= '" & DateTime2String_Time(BpDataCondition1.DateTimePicker1.Value) &
-                "' and MTime <= '" & DateTime2String_Time(BpDataCondition1.DateTimePicker2.Value) & "'"
-        End If
-        sSqlQueryString &= " and PMeterSlotType != " & 3
-        sSqlQueryString &= " Order by MDate Desc,MTime Desc"
-
-        Dim dt_tmp As DataTable = findData_MResult(sSqlQueryString)
+        Dim dt_tmp As DataTable = BpDataCondition1.findData(iParasType, "MDate Desc,MTime Desc")
         If dt_tmp IsNot Nothing Then
             For Each r As DataRow In dt_tmp.Rows
                 Dim cells As New List(Of Object)

@@ -66,18 +66,7 @@ Public Class BPPrintReport
     ''' oldest first.
     ''' </summary>
     Private Function findReportData() As DataTable
-        Dim sWhere As String = " where UserNo = " & dr_Now_UserProfile("UserNo").ToString & " and PParasType = " & iParasType
-        If Convert.ToInt16(BpDataCondition1.CB_DataRange.SelectedValue) <> 99 Then
-            sWhere &= " and MDate >= '" & DateTime2String_Date(BpDataCondition1.DTP_BGFrom.Value.Date) &
-                "' and MDate <= '" & DateTime2String_Date(BpDataCondition1.DTP_BGTo.Value.Date) & "'"
-        End If
-        ' Time index 0 is the whole day; otherwise both whole-minute bounds are inclusive.
-        If BpDataCondition1.CB_TimeRange.SelectedIndex <> 0 Then
-            sWhere &= " and MTime >= '" & BpDataCondition1.DateTimePicker1.Value.ToString("HH:mm", CultureInfo.InvariantCulture) &
-                "' and MTime <= '" & BpDataCondition1.DateTimePicker2.Value.ToString("HH:mm", CultureInfo.InvariantCulture) & "'"
-        End If
-        sWhere &= " and PMeterSlotType != " & 3
-        Return findData_MResult(sWhere & " Order by MDate Asc,MTime Asc")
+        Return BpDataCondition1.findData(iParasType, "MDate Asc,MTime Asc")
     End Function
 
     ''' <summary>

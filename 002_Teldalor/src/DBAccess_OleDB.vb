@@ -37,6 +37,22 @@ Public Class DBAccess_OleDB
             Return Nothing
         End Try
     End Function
+
+    Public Function GetDataTable(ByVal SQL As String, parameters As OleDbParameterCollection) As DataTable
+        Try
+            Dim dt As New DataTable
+            Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
+            For Each parameter As OleDbParameter In parameters
+                cmd.Parameters.AddWithValue(parameter.ParameterName, parameter.Value)
+            Next
+            Dim da As OleDbDataAdapter = New OleDbDataAdapter(cmd)
+            da.Fill(dt)
+            Return dt
+        Catch ex As Exception
+            MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
+            Return Nothing
+        End Try
+    End Function
 	
 	
     ''' <summary>

@@ -177,10 +177,12 @@ Module PublicFunction
     End Sub
 
     ''' <summary>
-    ''' wherePhrase is the caller's " where ... Order by ..." text.
+    ''' wherePhrase is the caller's " where ... Order by ..." text; values, when given, fill its ?
+    ''' marks in order.
     ''' </summary>
-    Public Function findData_MResult(ByVal wherePhrase As String) As DataTable
-        Return DB().GetDataTable("SELECT * FROM MResult" & wherePhrase)
+    Public Function findData_MResult(ByVal wherePhrase As String, ByVal ParamArray values() As Object) As DataTable
+        If values.Length = 0 Then Return DB().GetDataTable("SELECT * FROM MResult" & wherePhrase)
+        Return DB().GetDataTable("SELECT * FROM MResult" & wherePhrase, Params(values))
     End Function
 
     ''' <summary>
