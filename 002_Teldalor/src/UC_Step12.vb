@@ -41,9 +41,9 @@ Public Class UC_Step12
         uc_Meter.Size = New Size(360, 200)
         Me.panel1.Controls.Add(uc_Meter)
         ' Location is set before Size because the height below reads the new Y. With Y = 197+200+5
-        ' = 402 and the designer height 101, the height is 518 - (402+101) - 10 = 5.
+        ' = 402, the height is 518 - 402 - 10 = 106.
         Me.label_err.Location = New Point(Me.Lab_Step2.Location.X, uc_Meter.Location.Y + uc_Meter.Size.Height + 5)
-        Me.label_err.Size = New Size(uc_Meter.Size.Width - 20, Me.panel1.Size.Height - (Me.label_err.Location.Y + Me.label_err.Size.Height) - 10)
+        Me.label_err.Size = New Size(uc_Meter.Size.Width - 20, Me.panel1.Size.Height - Me.label_err.Location.Y - 10)
         ' SelectMeter changes nothing in download mode, so Next stays hidden and disabled there.
         If Me.mode = setMode.download Then
             Me.btn_Next.Visible = False

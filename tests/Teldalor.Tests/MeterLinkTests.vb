@@ -1,3 +1,4 @@
+Imports System.Reflection
 Imports TeldaLor.BLE_PcLink.Connection
 
 ''' <summary>
@@ -92,6 +93,17 @@ Public Class MeterLinkTests
     Public Sub ConnectByCable_RefusesAMeterOfAnotherProjectNumber(project As String, bAccepted As Boolean)
         UseMeter("name=cable meter", "project=" & project, "submodel=B", "users=1")
         Assert.Equal(bAccepted, New PCLinkLib_Connect().Connect2Meter("", "TD4183B", True))
+    End Sub
+
+    <Fact>
+    Public Sub SetMeterTimeStep_ModelWithoutTheClockCommand_ShowsTheMessage()
+        ' The page reads MainForm.rm, the forms' default instance.
+        Global.Teldalor.My.MyProject.Forms.MainForm.rm = MainForm.Default.rm
+        Dim page As New UC_Step12(UC_Step12.setMode.setMeterTime)
+        GetType(UC_Step12).GetMethod("SelectMeter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(page, New Object() {"TD0000", False, "0"})
+        Assert.Equal(MainForm.Default.rm.GetString("UpdateMeterTime"), page.label_err.Text)
+        ' The label is tall enough to show its line.
+        Assert.True(page.label_err.Height >= page.label_err.PreferredHeight)
     End Sub
 
 End Class
