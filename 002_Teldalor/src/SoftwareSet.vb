@@ -360,9 +360,9 @@ Partial Public Class SoftwareSet
 
         DT_Out.Rows.Add(New Object() {"UserNo", PublicFunction.dr_Now_UserProfile("UserNo")})
         ' Rows 0, 1 and 2 must stay Lang, Height and Weight, in the order getComboData adds them.
-        DT_Out.Rows.Add(New Object() {"LanguageNo", DGV_personal.Rows(0).Cells(1).Value.ToString()}) 'UI Lang
-        DT_Out.Rows.Add(New Object() {"HeightUnit", DGV_personal.Rows(1).Cells(1).Value.ToString()}) 'UI Height
-        DT_Out.Rows.Add(New Object() {"WeightUnit", DGV_personal.Rows(2).Cells(1).Value.ToString()}) 'UI Weight
+        DT_Out.Rows.Add(New Object() {"LanguageNo", CellValue(DGV_personal.Rows(0).Cells(1))}) 'UI Lang
+        DT_Out.Rows.Add(New Object() {"HeightUnit", CellValue(DGV_personal.Rows(1).Cells(1))}) 'UI Height
+        DT_Out.Rows.Add(New Object() {"WeightUnit", CellValue(DGV_personal.Rows(2).Cells(1))}) 'UI Weight
 
         ' The profile names here do not always match My.Settings names. "BPUnit" is saved to
         ' SBPUnit and "IrtUnit" to SThermoUnit in PB_Save_Click.
@@ -413,13 +413,24 @@ Partial Public Class SoftwareSet
     End Function
 
     ''' <summary>
+    ''' The cell's ValueMember entry. Mono's combo cell keeps the chosen DisplayMember text as its
+    ''' value, so that text is turned back into the entry it stands for.
+    ''' </summary>
+    Private Function CellValue(ByVal cell As DataGridViewComboBoxCell) As String
+        For Each dr As DataRow In CType(cell.DataSource, DataTable).Rows
+            If dr(cell.DisplayMember).ToString() = cell.Value.ToString() Then Return dr(cell.ValueMember).ToString()
+        Next
+        Return cell.Value.ToString()
+    End Function
+
+    ''' <summary>
     ''' Returns the unit of the first row whose Tag equals p, or "-1" if there is none.
     ''' </summary>
     Private Function findNowUnit(ByVal p As Integer) As String
         Dim sOut As String = "-1"
         For i As Integer = 0 To dataGridView1.Rows.Count - 1
             If dataGridView1.Rows(i).Cells(0).Tag.ToString() = p.ToString() Then
-                sOut = dataGridView1.Rows(i).Cells(1).Value.ToString()
+                sOut = CellValue(dataGridView1.Rows(i).Cells(1))
                 Exit For
             End If
         Next

@@ -215,7 +215,8 @@ Public Class UserJobTests
         Start()
         main.OpenPanel(9)
         Dim s As SoftwareSet = main.c.Controls.OfType(Of SoftwareSet)().Single()
-        DirectCast(Member(s, "DGV_personal"), DataGridView).Rows(2).Cells(1).Value = "4096"
+        ' A pick in Mono's combo cell leaves the shown text, not the code, in the cell.
+        DirectCast(Member(s, "DGV_personal"), DataGridView).Rows(2).Cells(1).Value = PublicFunction.getUnitString(4096)
         Answer(Sub() Press(s, "PB_Save_Click"))
         Assert.Equal({Text("SoftwareSet_SaveOK")}, said)
         Assert.Equal(4096, Global.Teldalor.My.MySettings.Default.SWeightUnit)
