@@ -1,5 +1,3 @@
-Imports PCLinkMSChart
-
 ''' <summary>
 ''' This page charts the current user's blood pressure readings: systolic, diastolic and pulse as
 ''' three series of one chart, by date, by time of day or by weekday.

@@ -1,7 +1,3 @@
-Imports System.IO
-Imports System.Text
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' User control listing the current profile's blood pressure readings, filtered by date and time
 ''' of day, with export to .csv or .txt. ThermoDataList lists the thermometer readings on the same

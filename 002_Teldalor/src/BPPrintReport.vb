@@ -1,7 +1,3 @@
-Imports System.Globalization
-Imports CrystalDecisions.CrystalReports.Engine
-Imports PCLinkMSChart
-
 ''' <summary>
 ''' Print report of the current profile's blood pressure readings: the chart, the readings, and the
 ''' statistics of systolic, diastolic and pulse against the user's targets, shown in

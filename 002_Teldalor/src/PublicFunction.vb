@@ -1,8 +1,3 @@
-Imports System.Data.OleDb
-Imports System.Globalization
-Imports System.IO
-Imports MeasureType = Teldalor.GetDBData.MeasureType
-
 ''' <summary>
 ''' Data access, conversions and texts shared by the pages. Every query goes through DBAccess_OleDB on
 ''' TeldalorData\Result.teldalor. Measures are numbered as GetDBData.MeasureType, and 11, 12 and 13 are

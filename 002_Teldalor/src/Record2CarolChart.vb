@@ -1,7 +1,3 @@
-Imports System.Globalization
-Imports PCLinkMSChart
-Imports MeasureType = Teldalor.GetDBData.MeasureType
-
 Namespace MeterRecord
 
     ''' <summary>

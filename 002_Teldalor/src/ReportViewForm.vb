@@ -1,5 +1,3 @@
-Imports CrystalDecisions.CrystalReports.Engine
-
 ''' <summary>
 ''' Shows one print report in the report viewer.
 ''' </summary>

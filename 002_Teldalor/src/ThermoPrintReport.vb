@@ -1,6 +1,3 @@
-Imports CrystalDecisions.CrystalReports.Engine
-Imports PCLinkMSChart
-
 ''' <summary>
 ''' Print report of the current profile's thermometer readings, on the page of BPPrintReport: the
 ''' chart, the readings and the statistics of the temperature against the user's target.

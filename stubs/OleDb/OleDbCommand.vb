@@ -1,7 +1,6 @@
 ' Stands in for System.Data.OleDb.OleDbCommand, OleDbParameter and OleDbParameterCollection (Jet OLE
 ' DB is not implemented under Mono): the command runs on the SQLite connection, with its "?"
 ' parameters bound by position as OLE DB does.
-Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
 

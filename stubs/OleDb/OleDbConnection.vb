@@ -1,8 +1,6 @@
 ' Stands in for System.Data.OleDb.OleDbConnection (Jet OLE DB is not implemented under Mono): the
 ' database named by the connection string's Data Source is an SQLite file, created on first use from
 ' the SQL file of the same name and relative folder shipped next to the program.
-Imports System.IO
-Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
 

@@ -1,6 +1,5 @@
 ' Stands in for System.Data.OleDb.OleDbDataAdapter and OleDbDataReader (Jet OLE DB is not implemented
 ' under Mono): they read through SQLite's adapter and reader.
-Imports Mono.Data.Sqlite
 
 Namespace Global.System.Data.OleDb
 

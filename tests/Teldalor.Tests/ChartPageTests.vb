@@ -1,8 +1,3 @@
-Imports System.Globalization
-Imports System.Reflection
-Imports System.Windows.Forms
-Imports PCLinkMSChart
-
 ''' <summary>
 ''' The three chart pages as MainForm opens them, on a fresh database made from the shipped SQL: each
 ''' draws the current user's readings its filter bar selects, and the chart gives its picture as PNG.

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports TeldaLor.BLE_PcLink.Connection
-
 ''' <summary>
 ''' Download and meter clock through PCLinkLib_Connect, over BLE and cable, against simulated meters
 ''' written for each test and named in TELDALOR_METERS.

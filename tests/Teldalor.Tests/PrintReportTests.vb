@@ -1,7 +1,3 @@
-Imports System.Globalization
-Imports System.Windows.Forms
-Imports CrystalDecisions.CrystalReports.Engine
-
 ''' <summary>
 ''' The print reports (BG, BP, thermometer) on a fresh database with a few readings of each kind:
 ''' the page is shown, its query button clicked, and the report the viewer opens with is read.

@@ -1,6 +1,3 @@
-Imports System.Globalization
-Imports System.Threading
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -17,7 +14,7 @@ Public Class DatabaseTests
         Directory.CreateDirectory(tempDir)
         Directory.SetCurrentDirectory(tempDir)
         Call New DBAccess_OleDB(Path.Combine("TeldalorData", "Result.teldalor")).ClearConnect()
-        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         Global.Teldalor.My.MySettings.Default.GlucoseUnit = 1
     End Sub
 
@@ -139,7 +136,7 @@ Public Class ConversionTests
     Private ReadOnly settings As Global.Teldalor.My.MySettings = Global.Teldalor.My.MySettings.Default
 
     Public Sub New()
-        Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
+        Threading.Thread.CurrentThread.CurrentCulture = CultureInfo.InvariantCulture
         settings.GlucoseUnit = 1
         settings.SHeightUnit = &H200
         settings.SWeightUnit = &H800

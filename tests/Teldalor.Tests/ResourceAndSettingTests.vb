@@ -1,7 +1,3 @@
-Imports System.Drawing
-Imports System.Globalization
-Imports System.Resources
-
 Public Class ResourceAndSettingTests
 
     ''' <summary>

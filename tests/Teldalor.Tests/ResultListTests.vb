@@ -1,7 +1,3 @@
-Imports System.Reflection
-Imports System.Text
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' The result lists through their own query paths, on a fresh database made from the shipped SQL in
 ''' a temporary working directory. The dialogs and message boxes a page opens are answered by a

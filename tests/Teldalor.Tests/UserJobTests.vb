@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports System.Windows.Forms
-
 ''' <summary>
 ''' The user jobs through the program's own windows. The main window starts as Sub Main starts it, on
 ''' a fresh database in a temporary working directory; each modal window (dialog or message box) is

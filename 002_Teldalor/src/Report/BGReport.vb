@@ -1,5 +1,3 @@
-Imports CrystalDecisions.CrystalReports.Engine
-
 Namespace Report
     ''' <summary>
     ''' The blood glucose report of BGPrintReport. It has no layout of its own: the viewer shows the
