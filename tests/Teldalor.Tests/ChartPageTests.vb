@@ -6,7 +6,6 @@ Public Class ChartPageTests
     Implements IDisposable
 
     Private ReadOnly database As New DatabaseTests()
-    Private ReadOnly host As New Form
     Private ReadOnly other As String
 
     Public Sub New()
@@ -18,11 +17,9 @@ Public Class ChartPageTests
         Global.Teldalor.My.MyProject.Forms.MainForm.rm = MainForm.Default.rm
         other = DatabaseTests.AddUser("C2")("UserNo").ToString
         PublicFunction.dr_Now_UserProfile = DatabaseTests.AddUser("C1")
-        host.Show()
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        host.Dispose()
         database.Dispose()
     End Sub
 
@@ -52,11 +49,11 @@ Public Class ChartPageTests
     End Function
 
     ''' <summary>
-    ''' Puts the page on a window, as MainForm does, so its Load runs the first query, then draws the
+    ''' Creates the page's control, so its Load runs the first query as on MainForm, then draws the
     ''' date, time-of-day and weekday charts.
     ''' </summary>
     Private Function Shown(ByVal page As UserControl, ByVal kinds As ComboBox) As TrendChart()
-        host.Controls.Add(page)
+        page.CreateControl()
         Dim charts() As TrendChart = {Draw(page, kinds, 0), Draw(page, kinds, 1), Draw(page, kinds, 2)}
         Assert.Equal({GetType(LinearTrend), GetType(LinearTrendByTime), GetType(LinearTrendByWeek)}, charts.Select(Function(c) c.GetType()))
         Return charts
