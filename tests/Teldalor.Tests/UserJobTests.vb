@@ -28,6 +28,8 @@ Public Class UserJobTests
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
             f.Close()
         Next
+        ' Answers still posted to the closed windows run now, not in the next test.
+        Application.DoEvents()
         Directory.SetCurrentDirectory(oldDir)
         Directory.Delete(tempDir, True)
     End Sub
