@@ -22,6 +22,9 @@ namespace MeterSimulator
         static readonly string[] sites = { "Ear", "Forehead", "Rectal", "Armpit", "ObjectSurface", "Room" };
         static readonly Dictionary<string, int> substances = new Dictionary<string, int>(StringComparer.OrdinalIgnoreCase)
             { { "Glucose", 0 }, { "HCT", 6 }, { "Ketone", 7 }, { "UA", 8 }, { "CHOL", 9 }, { "HB", 11 }, { "Lactate", 12 } };
+        // The measure-range query (0x2F 0xA2) names the parameter by its own code, not by the record's substance code.
+        static readonly Dictionary<string, int> rangeCodes = new Dictionary<string, int>(StringComparer.OrdinalIgnoreCase)
+            { { "Glucose", 0 }, { "Ketone", 1 }, { "UA", 2 }, { "CHOL", 3 }, { "HB", 4 }, { "Lactate", 5 }, { "HCT", 6 } };
 
         public string Mac { get; private set; }
         public string Name { get; private set; }
@@ -97,7 +100,7 @@ namespace MeterSimulator
                         break;
                     case "sysflag": m.sysFlag = Convert.ToByte(value, 16); break;
                     case "count": m.lastIndexCount = value.ToLowerInvariant() == "lastindex"; break;
-                    case "range": m.measureRanges[substances[words[0]]] = new[] { byte.Parse(words[1]), byte.Parse(words[2]) }; break;
+                    case "range": m.measureRanges[rangeCodes[words[0]]] = new[] { byte.Parse(words[1]), byte.Parse(words[2]) }; break;
                     case "warning": m.warningRanges[Array.IndexOf(meals, words[0])] = new[] { byte.Parse(words[1]), byte.Parse(words[2]) }; break;
                     case "live":
                         m.hasSensor = true;

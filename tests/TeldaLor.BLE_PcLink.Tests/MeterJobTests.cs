@@ -76,6 +76,8 @@ namespace TeldaLor.BLE_PcLink.Tests
             Assert.ThrowsAny<Exception>(() => meter.GetDateTime());
             Assert.True(meter.Connect("C4BE84A13128"));
             Assert.Equal(new DateTime(2024, 3, 1, 9, 30, 0), meter.GetDateTime());
+            conn.DisconnectMeter();
+            Assert.Equal("3128", MeterManager.GetConnectedMeter(conn, MeterType.BP, "C4BE84A13128").GetMeterInfo().ProjectNo);
         }
 
         [Fact]
@@ -108,16 +110,25 @@ namespace TeldaLor.BLE_PcLink.Tests
         [Fact]
         public void ReadsGlucoseRecordsWithStatusFromTheMeterRange()
         {
-            GenBgmMeter meter = Bg("range=Glucose 7 30\nrange=Ketone 1 24\n" +
+            GenBgmMeter meter = Bg("range=Glucose 7 30\nrange=Ketone 2 9\n" +
                 "record=2024-02-27 07:10 glucose=50 meal=AC\nrecord=2024-02-28 12:40 glucose=120 meal=PC\n" +
                 "record=2024-02-29 19:20 glucose=350 meal=Exercise\nrecord=2024-02-29 20:00 glucose=65535\n" +
-                "record=2024-02-29 21:00 glucose=300 type=Ketone meal=QC\n");
+                "record=2024-02-29 21:00 glucose=200 type=Ketone meal=QC\n");
             Assert.Equal(5, meter.GetRecordAmount(MeterUserNo.CurrentUser));
             List<BloodGlucose> recs = meter.GetAllRecord(MeterUserNo.CurrentUser).Cast<BloodGlucose>().ToList();
-            Assert.Equal(new[] { "21:00 300 QC Ketone High", "20:00 65535 Gen Glucose Invalid", "19:20 350 Exercise Glucose High",
+            Assert.Equal(new[] { "21:00 200 QC Ketone High", "20:00 65535 Gen Glucose Invalid", "19:20 350 Exercise Glucose High",
                 "12:40 120 PC Glucose Normal", "07:10 50 AC Glucose Low" },
                 recs.Select(r => r.MeasureDateTime.ToString("HH:mm") + " " + r.Value + " " + r.BloodPara1 + " " + r.BloodPara2 + " " + r.MeasuredStatus));
             Assert.Equal(new DateTime(2024, 2, 27, 7, 10, 0), recs[4].MeasureDateTime);
+        }
+
+        [Fact]
+        public void ReadsEachUsersGlucoseRecordsFromATwoUserMeter()
+        {
+            GenBgmMeter meter = Open<GenBgmMeter>(MeterType.BG, "C4BE84A14238", "4238", "record=2024-02-27 07:10 glucose=98 user=1\n" +
+                "record=2024-02-28 07:10 glucose=104 user=1\nrecord=2024-02-27 08:00 glucose=150 user=2\n", "A", 2);
+            Assert.Equal(new[] { 104, 98 }, meter.GetAllRecord(MeterUserNo.User1).Cast<BloodGlucose>().Select(r => r.Value));
+            Assert.Equal(new[] { 150 }, meter.GetAllRecord(MeterUserNo.User2).Cast<BloodGlucose>().Select(r => r.Value));
         }
 
         [Fact]

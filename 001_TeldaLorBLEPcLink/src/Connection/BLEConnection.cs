@@ -245,6 +245,7 @@ namespace TeldaLor.BLE_PcLink.Connection
         //主動斷線
         public override void DisconnectMeter()
         {
+            isConnect = false;
             disconnectBLE();
             System.GC.Collect();
         }

@@ -229,8 +229,11 @@ namespace TeldaLor.BLE_PcLink.Meter
             bool specRangeOK = false;
             bool specRangeItemExist = false;
 
-            // This always reads from the current user, whatever user was passed in.
-            userNo = MeterUserNo.CurrentUser;
+            // A single-user meter is always read from the current user, whatever user was passed in.
+            if (IsSingleUserMeter())
+            {
+                userNo = MeterUserNo.CurrentUser;
+            }
 
             //record1low & record1high & flagByte1
             AbstractConnection conn = connection;
