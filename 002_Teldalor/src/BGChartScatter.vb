@@ -31,6 +31,7 @@ Public Class BGChartScatter
     ''' </summary>
     Private Sub ApplyChart()
         Me.Focus()
+        For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next
         panel1.Controls.Clear()
 
         Dim DateFrom As Date
@@ -105,6 +106,7 @@ Public Class BGChartScatter
 
         Dim sUnit As String = getUserSetting_Unit_Name(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
 
+        For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next
         panel1.Controls.Clear()
 
         Dim sP1Para As String = getParasTypeName2(0, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))

@@ -220,6 +220,7 @@ Public Class BGDataList
         If e.RowIndex >= 0 Then
             Dim ed As New BGResultEditForm(BGDataGridView1.Rows.Item(e.RowIndex))
             ed.ShowDialog()
+            ed.Dispose()
         End If
         ' The list is reloaded after any double-click, including one on a header where no dialog
         ' opens.

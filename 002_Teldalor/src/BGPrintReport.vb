@@ -180,6 +180,7 @@ Partial Public Class BGPrintReport
                     ' The image is read after showChart, because the bytes come from the rendered
                     ' chart.
                     forData = folChart.getImage
+                    folChart.Dispose()
                     '----------------------------最後才轉檔-------------------------------------------------------
 
                 Case 1  '折線圖(按時間為主)
@@ -233,6 +234,7 @@ Partial Public Class BGPrintReport
 
                     folChart.showChart()
                     forData = folChart.getImage
+                    folChart.Dispose()
 
                 Case 2
                     ' Entries are added in the order the weekday chart lays out its categories;
@@ -297,6 +299,7 @@ Partial Public Class BGPrintReport
 
                     folChart.showChart()
                     forData = folChart.getImage
+                    folChart.Dispose()
 
             End Select
 
@@ -579,6 +582,8 @@ Partial Public Class BGPrintReport
         '顯視圖表--Start-------------------------------------
         Dim showForm As New ReportViewForm(reportCrystal)
         showForm.ShowDialog()
+        showForm.Dispose()
+        reportCrystal.Dispose()
         btnOK.Focus()
         '顯視圖表--End----------------------------------------------------------------
     End Sub

@@ -27,6 +27,7 @@ Public Class BPChartScatter
 
         Dim Chart As TrendChart = getChart(BPDataCondition1.findData(1, "MDate Asc,MTime Asc"), BPDataCondition1)
         ' Each query replaces the previous chart.
+        For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next
         panel1.Controls.Clear()
         If Chart IsNot Nothing Then
             panel1.Controls.Add(Chart)

@@ -131,7 +131,8 @@ Public Class BPPrintReport
                 folChart.ExeQuery(para, unit, sUnit, True, para <> LTParaEnum.Para_BP)
             End If
             folChart.showChart()
-            Return folChart.getImage
+            getChart = folChart.getImage
+            folChart.Dispose()
         Catch ex As Exception
             MessageBox.Show(ex.Message)
             Return Nothing
@@ -256,6 +257,8 @@ Public Class BPPrintReport
         Me.Cursor = Cursors.Default
         Dim showForm As New ReportViewForm(reportCrystal)
         showForm.ShowDialog()
+        showForm.Dispose()
+        reportCrystal.Dispose()
         btnOK.Focus()
     End Sub
 

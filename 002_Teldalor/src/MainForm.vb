@@ -117,7 +117,12 @@ Partial Public Class MainForm
         ' run the same method, because the panels may only be read and changed on the UI thread.
         If Me.InvokeRequired Then
             Dim d As New delegate_inPB(AddressOf inPB)
-            Me.Invoke(d, pb)
+            ' Once the form has closed (bRUN False), an Invoke that races the handle's destruction
+            ' throws; the watcher then just ends.
+            Try
+                Me.Invoke(d, pb)
+            Catch ex As InvalidOperationException When Not bRUN
+            End Try
 
         Else
 
@@ -380,6 +385,7 @@ Partial Public Class MainForm
         REflashUserName()
         Me.LoadUserSetting(Me.CBox_UserName.SelectedIndex)
 
+        For Each oldPage As Control In Me.c.Controls.Cast(Of Control).ToArray() : oldPage.Dispose() : Next
         Me.c.Controls.Clear()
 
         Me.OpenPanel(Me.P_Panel)
@@ -572,6 +578,7 @@ Partial Public Class MainForm
     ''' 0 leaves it as it was.
     ''' </summary>
     Public Sub OpenPanel(ByVal IType As Short)
+        For Each oldPage As Control In Me.c.Controls.Cast(Of Control).ToArray() : oldPage.Dispose() : Next
         Me.c.Controls.Clear()
         Select Case IType
 
@@ -910,6 +917,7 @@ Partial Public Class MainForm
             End If
 
         Next
+        objg.Dispose()
 
         Me.CBox_UserName.DropDownWidth = Me.CBox_UserName.Width
 
@@ -927,6 +935,7 @@ Partial Public Class MainForm
         Me.LoadUserSetting(Me.CBox_UserName.SelectedIndex)
 
         '20170803
+        For Each oldPage As Control In Me.c.Controls.Cast(Of Control).ToArray() : oldPage.Dispose() : Next
         Me.c.Controls.Clear()
 
         Me.OpenPanel(0)

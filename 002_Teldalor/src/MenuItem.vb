@@ -37,7 +37,7 @@ Public Class MenuItem
     ''' The designer reads and writes the menu type through this property. The click handler uses
     ''' that value to choose the panel.
     ''' </summary>
-    <ComponentModel.DefaultValue("MenuItemType.BGDataList"), ComponentModel.Category("資料")> Public Property MenuItem_Renamed() As MenuItemType
+    <ComponentModel.DefaultValue(MenuItemType.DownLoadData), ComponentModel.Category("資料")> Public Property MenuItem_Renamed() As MenuItemType
         Get
             Return Me.WType
         End Get
@@ -180,6 +180,8 @@ Public Class MenuItem
         ' 在點陣圖檔上繪製字串。
         stringHeight = (Me.Height \ 2) - (stringHeight / 2)
         myGraphics.DrawString(LabelStr, myFont2, myBrush2, 0, stringHeight)
+        myGraphics.Dispose() : path.Dispose() : LGB.Dispose() : myBrush2.Dispose() : myFont2.Dispose()
+        If Panel1.BackgroundImage IsNot Nothing Then Panel1.BackgroundImage.Dispose()
         Panel1.BackgroundImage = MyBitmap2
         Panel1.Refresh()
         Panel1.BringToFront()
@@ -189,6 +191,7 @@ Public Class MenuItem
         If Panel1 Is Nothing Then
             Panel1 = New Panel
         End If
+        If Panel1.BackgroundImage IsNot Nothing Then Panel1.BackgroundImage.Dispose()
         Panel1.BackgroundImage = Nothing
         ' Unlike ClearImage, the caption is drawn onto the MSG_Button resource image instead of a
         ' new blank bitmap.
@@ -204,6 +207,7 @@ Public Class MenuItem
         ' 在點陣圖檔上繪製字串。
         stringHeight = (Me.Height \ 2) - (stringHeight / 2)
         myGraphics.DrawString(LabelStr, myFont2, myBrush2, 0, stringHeight)
+        myGraphics.Dispose() : myBrush2.Dispose() : myFont2.Dispose()
         Panel1.BackgroundImage = MyBitmap2
         Panel1.Refresh()
         Panel1.BringToFront()

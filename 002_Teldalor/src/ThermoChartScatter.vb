@@ -78,6 +78,7 @@ Public Class ThermoChartScatter
         Dim T_Unit As String = getUserSetting_Unit_Name(8)
         ' Each query replaces the previous chart; without the clear, new charts would pile up in
         ' the panel.
+        For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next
         panel1.Controls.Clear()
 
         Dim T_Para As String = MainForm.rm.GetString("Thermo")

@@ -29,6 +29,7 @@ Public Class ThermoDataList
         If e.RowIndex >= 0 Then
             Dim ed As New ThermoResultEditForm1(DataGridView1.Rows.Item(e.RowIndex))
             ed.ShowDialog()
+            ed.Dispose()
             Apply_Data(True)
         End If
     End Sub
