@@ -44,10 +44,9 @@ Partial Public Class SoftwareSet
             '此量測項目下的單位為0的話，就不往下執行
 
             If DT.Rows.Count = 0 Then
-                ' This stops at the first measure with no supported units, so no later measures
-                ' get a row. findNowUnit then returns "-1" for them and they are left out of the
-                ' save.
-                Exit For
+                ' A measure with no supported units gets no row; findNowUnit then returns "-1" for
+                ' it and it is left out of the save. Later measures still get their rows.
+                Continue For
             Else
 
 

@@ -225,6 +225,20 @@ Public Class UserJobTests
     End Sub
 
     <Fact>
+    Public Sub SoftwareSettingsKeepTheMeasuresAfterOneWithNoUnits()
+        Start()
+        PublicFunction.dt_SoftSetting.Rows(0)("Support_GlucoseUnit") = 0
+        main.OpenPanel(9)
+        Dim s As SoftwareSet = main.c.Controls.OfType(Of SoftwareSet)().Single()
+        Dim units As DataGridView = DirectCast(Member(s, "dataGridView1"), DataGridView)
+        Assert.Equal(3, units.Rows.Count) ' ketone, blood pressure, temperature
+        units.Rows(2).Cells(1).Value = PublicFunction.getUnitString(256)
+        Answer(Sub() Press(s, "PB_Save_Click"))
+        Assert.Equal({Text("SoftwareSet_SaveOK")}, said)
+        Assert.Equal(256L, Row("anna")("IRTUnit"))
+    End Sub
+
+    <Fact>
     Public Sub DeletingUsersRemovesTheirReadingsAndTheLastOneStartsOver()
         Start()
         AddUser("ben")
