@@ -7,8 +7,10 @@ Partial Public Class SoftwareSet
     Private DT_Weight As DataTable
     Private uc_Meter As UC_Meter
     Private Sub reload_UCMeter()
-        ' The old meter control is taken off the page before a new one is built in its place.
+        ' The old meter control is taken off the page and disposed before a new one is built in its
+        ' place.
         Me.Controls.Remove(uc_Meter)
+        If uc_Meter IsNot Nothing Then uc_Meter.Dispose()
         uc_Meter = New UC_Meter(True, Color.FromArgb(66, 66, 66), UC_Step12.setMode.download)
         uc_Meter.Location = New Point(14, 4)
         uc_Meter.Size = New Size(358, 555)
