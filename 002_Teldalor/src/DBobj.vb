@@ -68,7 +68,7 @@ Friend Class DBobj
             adapter.Fill(userInfoTable)
             Return userInfoTable
         Catch ex As Exception
-            Return Nothing
+            Throw
         End Try
 
     End Function
@@ -76,16 +76,17 @@ Friend Class DBobj
     ''' <summary>
     ''' Maps a reading time to slot 1 to 8 using the seven boundary times in the patient's profile.
     ''' Each upper bound is inclusive. With Time1 07:00 and Time2 09:00, a reading at 07:00 gives 1
-    ''' and one at 08:30 gives 2. The profile row must exist and UP_Time1 to UP_Time7 must be
-    ''' ascending. A missing row throws here.
+    ''' and one at 08:30 gives 2. Only the time of day counts, not the date. The profile row must
+    ''' exist and UP_Time1 to UP_Time7 must be ascending. A missing row throws here.
     ''' </summary>
     Public Function getUserSlot(ByVal UserID As String, ByVal MTime As DateTime) As Int16
         Dim userInfoTable As DataTable = getUserDataTable(UserID)
         Dim TimeArray(8) As DateTime
 
-        ' A time-only string converts to today's date at that time. A reading dated on any other
-        ' day therefore falls outside every range and gets 0.
+        ' A time-only string converts to today's date at that time, so the reading is moved to
+        ' that day at its own time before it is compared.
         TimeArray(0) = Convert.ToDateTime("00:00")
+        MTime = TimeArray(0).Add(MTime.TimeOfDay)
         TimeArray(1) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time1").ToString)
         TimeArray(2) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time2").ToString)
         TimeArray(3) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time3").ToString)
@@ -93,8 +94,8 @@ Friend Class DBobj
         TimeArray(5) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time5").ToString)
         TimeArray(6) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time6").ToString)
         TimeArray(7) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time7").ToString)
-        ' Times after 23:59:00, such as 23:59:30, match no range and return 0.
-        TimeArray(8) = Convert.ToDateTime("23:59")
+        ' The last range runs to the end of the day, so 23:59:30 still gives 8.
+        TimeArray(8) = TimeArray(0).AddDays(1)
 
         If (MTime >= TimeArray(0)) AndAlso (MTime <= TimeArray(1)) Then
             Return 1
@@ -127,6 +128,7 @@ Friend Class DBobj
         Dim iBGType As Integer
 
         TimeArray(0) = Convert.ToDateTime("00:00")
+        MTime = TimeArray(0).Add(MTime.TimeOfDay)
         TimeArray(1) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time1").ToString)
         TimeArray(2) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time2").ToString)
         TimeArray(3) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time3").ToString)
@@ -134,7 +136,7 @@ Friend Class DBobj
         TimeArray(5) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time5").ToString)
         TimeArray(6) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time6").ToString)
         TimeArray(7) = Convert.ToDateTime(userInfoTable.Rows(0)("UP_Time7").ToString)
-        TimeArray(8) = Convert.ToDateTime("23:59")
+        TimeArray(8) = TimeArray(0).AddDays(1)
 
 
         If (MTime >= TimeArray(0)) AndAlso (MTime <= TimeArray(1)) Then
@@ -198,7 +200,7 @@ Friend Class DBobj
 	
     ''' <summary>
     ''' Leaves the connection open so the reader stays usable. The caller closes the reader and then
-    ''' calls DisConnetDB.
+    ''' calls DisConnetDB. A failed command closes the connection and returns Nothing.
     ''' </summary>
     Public Function ExecuteCmdPar(ByVal SQL As String, ByVal parameters As OleDbParameterCollection) As OleDbDataReader
         Try
@@ -217,6 +219,7 @@ Friend Class DBobj
             Return reader
 
         Catch ex As Exception
+            DisConnetDB()
             Return Nothing
         End Try
     End Function
