@@ -65,8 +65,7 @@ Public Class DBAccess_OleDB
 	
     Public Function ExecuteCmd(ByVal SQL As String, parameters As OleDbParameterCollection) As Integer
         Try
-            ' The connection is opened on first use and left open. Nothing in this class ever
-            ' closes it.
+            ' The connection is opened on first use and left open. Only ClearConnect closes it.
             If conn.State <> ConnectionState.Open Then conn.Open()
 						
             Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
@@ -120,9 +119,8 @@ Public Class DBAccess_OleDB
             If conn.State <> ConnectionState.Open Then conn.Open()
 
             Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
-            ' A query that returns no row makes ToString throw. The catch then shows a message and
-            ' returns Nothing.
-            strNo = cmd.ExecuteScalar.ToString()
+            ' A query that returns no row gives an empty string.
+            strNo = Convert.ToString(cmd.ExecuteScalar())
             Return strNo
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
@@ -131,10 +129,11 @@ Public Class DBAccess_OleDB
     End Function
 	
     ''' <summary>
-    ''' Only the shared reference is dropped; the connection is not closed. The next constructor
-    ''' builds a fresh one.
+    ''' The shared connection is closed and its reference dropped. The next constructor builds a
+    ''' fresh one.
     ''' </summary>
     Public Sub ClearConnect()
+		If defaultinstinct IsNot Nothing Then defaultinstinct.Close()
 		defaultinstinct=Nothing
     End Sub
 
