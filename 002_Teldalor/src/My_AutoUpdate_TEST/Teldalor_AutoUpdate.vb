@@ -21,7 +21,7 @@ Namespace Global.My_AutoUpdate_TEST
 
             myWebClient = New System.Net.WebClient()
 
-            sRemotePath.ToLower()
+            sRemotePath = sRemotePath.ToLower()
 
             sRemotePath = sRemotePath.Replace("http://", "")
 
@@ -31,7 +31,7 @@ Namespace Global.My_AutoUpdate_TEST
             Try
 
                 HT.Clear()
-                myWebClient.DownloadFile(sRemoteUri + sfile, sfile)
+                myWebClient.DownloadFile(sRemoteUri + sfile, Application.StartupPath + "/" + sfile)
                 doc_Update.Load(Application.StartupPath + "/" + sfile)
 
                 For Each n As XmlNode In doc_Update.DocumentElement.ChildNodes
@@ -83,15 +83,15 @@ Namespace Global.My_AutoUpdate_TEST
 
 
                 Dim strBK As String = ""
-                strBK = "Teldalor_AutoUpdate_EXE.exe_"
+                strBK = Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe_"
                 strBK = strBK + DateTime.Now.Year.ToString() + DateTime.Now.Month.ToString() + DateTime.Now.Day.ToString()
                 strBK = strBK + DateTime.Now.Hour.ToString() + DateTime.Now.Minute.ToString() + DateTime.Now.Second.ToString()
 
                 Try
                     File.Move(Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe", strBK)
-                    myWebClient.DownloadFile(sRemoteUri + "\Teldalor_AutoUpdate_EXE.exe", "Teldalor_AutoUpdate_EXE.exe")
+                    myWebClient.DownloadFile(sRemoteUri + "\Teldalor_AutoUpdate_EXE.exe", Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
                 Catch
-                    File.Move(strBK, Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
+                    If File.Exists(strBK) Then File.Move(strBK, Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
                     MessageBox.Show("AutoUpdate 程式下載失敗")
                     Return False
                 End Try
@@ -99,7 +99,7 @@ Namespace Global.My_AutoUpdate_TEST
                 File.Delete(strBK)
             Else
                 Try
-                    myWebClient.DownloadFile(sRemoteUri + "\Teldalor_AutoUpdate_EXE.exe", "Teldalor_AutoUpdate_EXE.exe")
+                    myWebClient.DownloadFile(sRemoteUri + "\Teldalor_AutoUpdate_EXE.exe", Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
                 Catch
                     MessageBox.Show("AutoUpdate 程式下載失敗")
                     Return False
