@@ -178,6 +178,7 @@ Partial Public Class PCLinkLib_Connect
                         bConRes = False
                     End Try
                     If Not bConRes Then
+                        myConn.DisconnectMeter() ' a Connect that returned False may have left the link open
                         myConn = New Connection.SiliconLabHIDConnection(MeterVID, MeterPID, Connection.BaudRateType.baudrate9600)
                         myMeter = New Meter.Td4222(myConn, 1, 50, 1000, 1)
                         Try
@@ -218,6 +219,7 @@ Partial Public Class PCLinkLib_Connect
                         myConn.DisconnectMeter()
                     End Try
                     If Not bConRes Then
+                        myConn.DisconnectMeter() ' a Connect that returned False may have left the link open
                         myConn = New Connection.SiliconLabHIDConnection(MeterVID, MeterPID, Connection.BaudRateType.baudrate9600)
                         Try
                             myMeter = New Meter.Record.Td3213(myConn, 7, 50, 500, 3)
@@ -242,6 +244,7 @@ Partial Public Class PCLinkLib_Connect
                         bConRes = False
                     End Try
                     If Not bConRes Then
+                        myConn.DisconnectMeter() ' a Connect that returned False may have left the link open
                         myConn = New Connection.SiliconLabHIDConnection(MeterVID, MeterPID, Connection.BaudRateType.baudrate9600)
                         myMeter = New Meter.Td3018_527(myConn, 10, 50, 500, 1)
                         Try
@@ -287,16 +290,17 @@ Partial Public Class PCLinkLib_Connect
                             sProjectNo = MeterInfo.ProjectNo.Substring(0, 4)
                         End If
 
-                        ' From here bConRes is True only for MeterID "4183B", "4183D_" or "4183D";
-                        ' any other ID reaching this point ends with False and the link closed.
-                        bConRes = False
+                        ' A meter whose project number equals MeterID is accepted, as on the serial
+                        ' path; otherwise only the "4183B", "4183D_" and "4183D" checks below can
+                        ' accept it, and any other ID ends with False and the link closed.
+                        bConRes = sProjectNo.ToLower() = MeterID.ToLower()
                         If MeterID = "4183B" Then
                             ' Example: ProjectNo "4183" with SubModel "B" gives "4183b", which
                             ' matches MeterID "4183B" case-insensitively.
                             If sProjectNo.ToLower() & MeterInfo.SubModel.ToLower() = MeterID.ToLower() Then
                                 bConRes = True
                             End If
-                        Else
+                        ElseIf Not bConRes Then
                             Dim ibtParaMin As Integer = 0
                             Dim ibtParaMax As Integer = 0
                             ' The cast to GenBgmMeter throws for any other meter class, and the
@@ -377,8 +381,9 @@ Partial Public Class PCLinkLib_Connect
             Try
                 Select Case MeterID
                     Case "4243"
-                        ' Only "4243" reuses the rate found by the probe; the other models open
-                        ' the port at their own fixed rates.
+                        ' Only "4243" and the models left to autodetection (Case Else) reuse the
+                        ' rate found by the probe; the other models open the port at their own
+                        ' fixed rates.
                         myRSConn = New RS232Connection(sPortName, connectBaudRateType)
                         myMeter = New Td4243(myRSConn, 7, 50, 500, iretry)
                         bConRes = myMeter.Connect()
@@ -436,6 +441,7 @@ Partial Public Class PCLinkLib_Connect
                             bConRes = False
                         End Try
                         If Not bConRes Then
+                            myRSConn.DisconnectMeter() ' a Connect that returned False may have left the link open
                             myRSConn = New RS232Connection(sPortName, Connection.BaudRateType.baudrate9600)
                             myMeter = New Meter.Td4222(myRSConn, 1, 50, 1000, iretry)
                             Try
@@ -474,6 +480,7 @@ Partial Public Class PCLinkLib_Connect
                             myRSConn.DisconnectMeter()
                         End Try
                         If Not bConRes Then
+                            myRSConn.DisconnectMeter() ' a Connect that returned False may have left the link open
                             myRSConn = New RS232Connection(sPortName, Connection.BaudRateType.baudrate9600)
                             Try
                                 myMeter = New Td3213(myRSConn, 7, 50, 500, iretry)
@@ -497,6 +504,7 @@ Partial Public Class PCLinkLib_Connect
                             bConRes = False
                         End Try
                         If Not bConRes Then
+                            myRSConn.DisconnectMeter() ' a Connect that returned False may have left the link open
                             myRSConn = New RS232Connection(sPortName, Connection.BaudRateType.baudrate9600)
                             myMeter = New Td3018_527(myRSConn, 10, 50, 500, iretry)
                             Try
@@ -508,7 +516,7 @@ Partial Public Class PCLinkLib_Connect
                             End Try
                         End If
                     Case Else
-                        myRSConn = ConnectionManager.CreateRS232Connection(sPortName, BaudRateType.baudrate19200)
+                        myRSConn = ConnectionManager.CreateRS232Connection(sPortName, connectBaudRateType)
                         If Not myRSConn Is Nothing Then
                             myMeter = PcLink.Meter.MeterManager.GetConnectedMeter(myRSConn)
                             bConRes = True
@@ -545,6 +553,7 @@ Partial Public Class PCLinkLib_Connect
 
             Catch
                 bConRes = False
+                disConnect()
             End Try
 
         End If
@@ -566,7 +575,7 @@ Partial Public Class PCLinkLib_Connect
                 Dim st_for As Integer = 0
                 Dim end_for As Integer = 0
                 Select Case sMeterID.ToUpper()
-                    Case "TD3261"
+                    Case "3261"
                         st_for = 2
                         end_for = 2
                     Case Else
@@ -574,7 +583,7 @@ Partial Public Class PCLinkLib_Connect
                         end_for = 1
                 End Select
                 ' With the bounds set above, only indexes 0 to 2 are reached: 19200 then 9600 by
-                ' default, and 115200 alone for "TD3261".
+                ' default, and 115200 alone for "3261".
                 For bauRatei As Integer = st_for To end_for
                     If bauRatei = 0 Then
                         bauRate = BaudRateType.baudrate19200
@@ -598,10 +607,9 @@ Partial Public Class PCLinkLib_Connect
                     Else
                         bConRes = myRSConn.ConnectMeter()
                         If bConRes = True Then
-                            ' The remembered rate is looked up by position in Enum.GetValues,
-                            ' which orders members by underlying value. It therefore equals
-                            ' bauRate only while that order matches the 0-to-5 mapping above.
-                            connectBaudRateType = bauRateList(bauRatei)
+                            ' The rate that answered is remembered, whatever the order of the
+                            ' members in Enum.GetValues.
+                            connectBaudRateType = bauRate
                             Exit For
                         End If
                     End If
@@ -873,8 +881,8 @@ Partial Public Class PCLinkLib_Connect
                     System.Windows.Forms.MessageBox.Show(MainForm.Default.rm.GetString("Msg_DllError"), MainForm.APP_Title)
                     Return Nothing
                 End If
-                ' source_end is the last index of user A's full count, taken before the N cap and
-                ' reused unchanged for user B. Example: 10 records for A with N = 5 gives
+                ' source_end is the last index of user A's full count, taken before the N cap; it
+                ' is set to user B's before B is read. Example: 10 records for A with N = 5 gives
                 ' source_end 9 and a first limit of 5.
                 source_end = dataCountA - 1
                 dataCountA = Math.Min(dataCountA, N)
@@ -894,6 +902,9 @@ Partial Public Class PCLinkLib_Connect
                 For i = 1 To 2
                     If i = 2 Then
                         dataCountA = dataCountB
+                        ' User B's last stored index: the total less user A's full count
+                        ' (source_end + 1), less one.
+                        source_end = dataCount - source_end - 2
                     End If
                     source_start = 0
                     While source_start < dataCountA

@@ -72,6 +72,27 @@ Public Class MeterLinkTests
         AssertRow(DT.Rows(1), New DateTime(2024, 2, 26, 13, 0, 0), "PValue1", "155", "PMeterSlotType", "2", "PMeasuredStatus", "0")
     End Sub
 
+    <Fact>
+    Public Sub DownLoadOfATwoUserMeter_ReadsNoFurtherThanEachUsersOwnRecords()
+        ' User A has more records than user B, whose only record is a control (slot 3) reading.
+        UseMeter("mac=C4BE84A10003", "project=3261", "submodel=E", "users=2",
+                 "record=2024-02-26 08:00 glucose=98 meal=AC user=1", "record=2024-02-27 08:00 glucose=99 meal=AC user=1",
+                 "record=2024-02-27 09:00 glucose=100 meal=QC user=2")
+        Dim DT As DataTable = Nothing
+        ' A failed read shows a message box: it is closed so that the result can be seen.
+        Dim closer As New Timer With {.Interval = 50}
+        AddHandler closer.Tick, Sub() Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList().ForEach(Sub(f) f.Close())
+        closer.Start()
+        Try
+            DT = DownLoad("C4BE84A10003", "TD3261", False, 1)
+        Finally
+            closer.Dispose()
+        End Try
+        AssertRow(DT.Rows(0), New DateTime(2024, 2, 27, 8, 0, 0), "PValue1", "99")
+        AssertRow(DT.Rows(1), New DateTime(2024, 2, 27, 9, 0, 0), "PValue1", "100", "PMeterSlotType", "3")
+        Assert.Equal(2, DT.Rows.Count)
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
@@ -85,11 +106,13 @@ Public Class MeterLinkTests
     End Sub
 
     <Theory>
-    <InlineData("4183", True)>
-    <InlineData("4238", False)>
-    Public Sub ConnectByCable_RefusesAMeterOfAnotherProjectNumber(project As String, bAccepted As Boolean)
+    <InlineData("4183", "TD4183B", True)>
+    <InlineData("4238", "TD4183B", False)>
+    <InlineData("4238", "TD4238", True)>
+    <InlineData("3128", "TD3128", True)>
+    Public Sub ConnectByCable_AcceptsOnlyAMeterOfTheChosenModel(project As String, meterID As String, bAccepted As Boolean)
         UseMeter("name=cable meter", "project=" & project, "submodel=B", "users=1")
-        Assert.Equal(bAccepted, New PCLinkLib_Connect().Connect2Meter("", "TD4183B", True))
+        Assert.Equal(bAccepted, New PCLinkLib_Connect().Connect2Meter("", meterID, True))
     End Sub
 
     <Fact>
