@@ -104,6 +104,8 @@ Public Class UC_DownLoad
                     ' succeeded.
                     Call PublicFunction.update_Now_UserProfile_MeterConnectInfo(Minfo)
                     MessageBox.Show(MainForm.rm.GetString("Msg_ComOK"), MainForm.APP_Title)
+                    ' The page of an earlier round was only taken off the panel at step 1.
+                    If download_step3 IsNot Nothing Then download_step3.Dispose()
                     download_step3 = New UC_Download_Step3()
                     Panel1.Controls.Remove(Tab1_uc_Step12)
                     Panel1.Controls.Add(download_step3)
@@ -125,10 +127,11 @@ Public Class UC_DownLoad
 
             Case 4
                 Dim DataNum As Integer = download_step3.DownloadCount()
-                ' Zero means the count box was left empty.
+                ' Zero means the count box was left empty or holds no number.
                 If DataNum = 0 Then
                     MessageBox.Show(MainForm.rm.GetString("Msg_NotEmpty"), MainForm.APP_Title)
-                    IStep = 2
+                    ' Back to 3, so that the next Download click runs step 4 again.
+                    IStep = 3
                 Else
                     If downloadfromMeter(DataNum, Minfo.bisCable) Then
 

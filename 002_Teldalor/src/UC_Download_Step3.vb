@@ -49,9 +49,9 @@ Public Class UC_Download_Step3
             num = 2000
         ElseIf Me.CBox1.Text.Trim <> "" Then
             ' The designer limits typed text to 3 characters, so the value fits in Int16. Text
-            ' that is not a number throws FormatException here. Empty text returns 0, which the
-            ' caller treats as no selection.
-            num = Convert.ToInt16(Convert.ToInt32(Me.CBox1.Text))
+            ' that is not a number leaves 0, like empty text, which the caller treats as no
+            ' selection.
+            Int32.TryParse(Me.CBox1.Text, num)
         End If
         Return num
     End Function

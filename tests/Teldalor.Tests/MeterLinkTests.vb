@@ -93,6 +93,14 @@ Public Class MeterLinkTests
         Assert.Equal(2, DT.Rows.Count)
     End Sub
 
+    <Fact>
+    Public Sub DownloadCount_TextThatIsNoNumberCountsAsNoChoice()
+        Global.Teldalor.My.MyProject.Forms.MainForm.rm = MainForm.Default.rm
+        Dim page As New UC_Download_Step3
+        page.CBox1.Text = "ab"
+        Assert.Equal(0, page.DownloadCount())
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
