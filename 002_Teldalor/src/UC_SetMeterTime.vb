@@ -39,9 +39,9 @@ Public Class UC_SetMeterTime
         If RB_SysTime.Checked Then
             c = DateTime.Now
         Else
-            ' The parts are joined into a string and parsed with the current culture. For example,
-            ' hour 9, minute 5 and second 7 give "9:5:7". Milliseconds are dropped.
-            c = Convert.ToDateTime(DTP_Date.Value.Year.ToString() & "/" & DTP_Date.Value.Month.ToString() & "/" & DTP_Date.Value.Day.ToString() & " " & DTP_Time.Value.Hour.ToString() & ":" & DTP_Time.Value.Minute.ToString() & ":" & DTP_Time.Value.Second.ToString())
+            ' The parts are taken as Gregorian date and time, whatever the culture's calendar and
+            ' date pattern. Milliseconds are dropped.
+            c = New DateTime(DTP_Date.Value.Year, DTP_Date.Value.Month, DTP_Date.Value.Day, DTP_Time.Value.Hour, DTP_Time.Value.Minute, DTP_Time.Value.Second)
         End If
         Return c
     End Function

@@ -101,6 +101,21 @@ Public Class MeterLinkTests
         Assert.Equal(0, page.DownloadCount())
     End Sub
 
+    <Fact>
+    Public Sub SetMeterTimePage_TheChosenDateIsGregorianWhateverTheCultureCalendar()
+        Dim page As New UC_SetMeterTime
+        page.RB_SetTime.Checked = True
+        page.DTP_Date.Value = New DateTime(2031, 12, 24)
+        page.DTP_Time.Value = New DateTime(2031, 12, 24, 18, 45, 30)
+        Dim culture As CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New CultureInfo("th-TH")
+        Try
+            Assert.Equal(New DateTime(2031, 12, 24, 18, 45, 30), page.getTime())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
+    End Sub
+
     <Theory>
     <InlineData(False)>
     <InlineData(True)>
