@@ -419,14 +419,22 @@ Public Class UC_Meter
             cb_UserNo.DisplayMember = "Name"
             cb_UserNo.ValueMember = "Value"
             ' This restores the last slot the user picked. SelectionChangeCommitted does not fire
-            ' for this programmatic change, so the setting is not rewritten here.
+            ' for this programmatic change, so the setting is not rewritten here, unless this
+            ' meter lacks the saved slot (0 after a single-user meter): then its first slot is
+            ' selected and saved.
             cb_UserNo.SelectedValue = My.Settings.SUserNo
+            If cb_UserNo.SelectedIndex = -1 Then
+                cb_UserNo.SelectedIndex = 0
+                My.Settings.SUserNo = 1
+            End If
         Else
             showUserNo(False)
         End If
 
 
         Try
+            ' The previous meter's picture is released first.
+            If PB_MeterPicture.Image IsNot Nothing Then PB_MeterPicture.Image.Dispose()
             ' For en-US the "_mmol" picture variant is loaded. The path is relative to the working
             ' directory. A missing file leaves no image and a LightSteelBlue background.
             If MainForm.APPLang = "en-US" Then

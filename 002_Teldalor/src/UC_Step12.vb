@@ -146,7 +146,7 @@ Public Class UC_Step12
         End If
 
         s.BLE_MAC = sMeter_MAC
-        s.iCOM_Port = 0
+        s.iCOM_Port = iCOM_Port
         s.bMultiUser = MultiUser
         ' This throws if SUserNo does not hold an integer in Int32 range.
         s.iMeterUserNo = Convert.ToInt32(My.Settings.SUserNo.ToString)

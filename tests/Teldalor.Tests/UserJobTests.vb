@@ -225,6 +225,22 @@ Public Class UserJobTests
     End Sub
 
     <Fact>
+    Public Sub SettingsOfATwoUserMeterSaveItsFirstUserWhenTheSavedOneIsNotOnIt()
+        Start()
+        ' Slot 0, as a single-user meter leaves it.
+        Global.Teldalor.My.MySettings.Default.SUserNo = 0
+        main.OpenPanel(9)
+        Dim s As SoftwareSet = main.c.Controls.OfType(Of SoftwareSet)().Single()
+        Dim meter As UC_Meter = s.Controls.OfType(Of UC_Meter)().Single()
+        meter.CB_Meter.SelectedIndex = PublicFunction.getMeterInfo_ALL().Rows.Cast(Of DataRow)().ToList().FindIndex(Function(r) r("MeterID").ToString = "TD3261")
+        Assert.Equal(0, meter.cb_UserNo.SelectedIndex)
+        Answer(Sub() Press(s, "PB_Save_Click"))
+        Assert.Equal({Text("SoftwareSet_SaveOK")}, said)
+        Assert.Equal("1", Row("anna")("MeterUserNo").ToString)
+        Assert.Equal(1, Global.Teldalor.My.MySettings.Default.SUserNo)
+    End Sub
+
+    <Fact>
     Public Sub DeletingUsersRemovesTheirReadingsAndTheLastOneStartsOver()
         Start()
         AddUser("ben")
