@@ -22,6 +22,8 @@ Public Class UserJobTests
         db = New DBAccess_OleDB(Path.Combine("TeldalorData", "Result.teldalor"))
         PublicFunction.getUserCount()
         GetType(MainForm).GetField("defaultInstance", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
+        ' A main window another test class made but never showed is not reused.
+        Global.Teldalor.My.MyProject.Forms.MainForm = Nothing
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
