@@ -200,13 +200,19 @@ namespace MeterSimulator
 
         /// <summary>
         /// Hands the meter one command frame (eight bytes, sum last) and returns what it sends back: the reply, then
-        /// any live frames it starts streaming. A silent meter, a bad frame or an unknown command give no frames.
+        /// any live frames it starts streaming. A silent meter, a bad frame or an unknown command give no frames; a
+        /// meter that drops its link (fault=drop) throws on the first command and answers again after that.
         /// </summary>
         public List<byte[]> Answer(byte[] command)
         {
             List<byte[]> frames = new List<byte[]>();
             lock (this)
             {
+                if (fault == "drop")
+                {
+                    fault = "";
+                    throw new IOException("The meter dropped the link.");
+                }
                 if (poweredOff || fault == "silent" || command.Length != 8 || command[0] != 0x51
                     || command[7] != Sum(command, 7))
                     return frames;

@@ -3,6 +3,7 @@
 // ValueChanged notifications on another thread.
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Threading.Tasks;
 using MeterSimulator;
@@ -86,14 +87,17 @@ namespace Windows.Devices.Bluetooth.GenericAttributeProfile
         }
 
         /// <summary>
-        /// Hands the bytes to the meter; its frames are notified one by one, in order, on a worker thread.
+        /// Hands the bytes to the meter; its frames are notified one by one, in order, on a worker thread. A meter that
+        /// drops the link closes this service, so later writes throw until the service is opened again.
         /// </summary>
         public Task<GattCommunicationStatus> WriteValueAsync(IBuffer value, GattWriteOption writeOption)
         {
             if (service.Closed) throw new ObjectDisposedException("GattDeviceService");
             byte[] command = new byte[value.Length];
             using (DataReader reader = DataReader.FromBuffer(value)) reader.ReadBytes(command);
-            List<byte[]> frames = meter.Answer(command);
+            List<byte[]> frames;
+            try { frames = meter.Answer(command); }
+            catch (IOException) { service.Closed = true; throw; }
             Task.Run(() =>
             {
                 foreach (byte[] frame in frames)

@@ -81,6 +81,14 @@ namespace TeldaLor.BLE_PcLink.Tests
         }
 
         [Fact]
+        public void ReconnectsAndSendsAgainWhenTheLinkDrops()
+        {
+            GenBpmMeter meter = Bp("fault=drop\n");
+            Assert.Equal(new DateTime(2024, 3, 1, 9, 30, 0), meter.GetDateTime());
+            Assert.Equal("3128", meter.GetMeterInfo().ProjectNo);
+        }
+
+        [Fact]
         public void ReadsMeterInfoFirmwareAndSerialNumber()
         {
             GenBgmMeter meter = Bg("firmware=2023-05-10 1 3\nserial=10002DF10F182E02\n");

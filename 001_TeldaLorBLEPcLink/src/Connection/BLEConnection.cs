@@ -571,13 +571,15 @@ namespace TeldaLor.BLE_PcLink.Connection
                             {
                                 // When a write throws, the last connected MAC is reconnected and
                                 // the same command is sent again. checkSele is cleared first so
-                                // ConnectBLE does not disconnect for a different meter.
+                                // ConnectBLE does not disconnect for a different meter. The wait
+                                // releases the lock so ConnectBLE can post its result.
                                 string MAC = checkSele;
                                 checkSele = String.Empty;
+                                conn_FLAG = ConnectBLE_FLAG.none;
                                 Task.Run(() => ConnectBLE(MAC));
                                 while (conn_FLAG == ConnectBLE_FLAG.none)
                                 {
-                                    Thread.Sleep(1);
+                                    Monitor.Wait(ble_struct2DLL_Lock, 1);
                                 }
                                 // The 100 ms wait runs after conn_FLAG leaves none, before the
                                 // status is checked.
