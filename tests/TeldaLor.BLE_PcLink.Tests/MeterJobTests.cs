@@ -68,6 +68,15 @@ namespace TeldaLor.BLE_PcLink.Tests
         }
 
         [Fact]
+        public void FailedDeviceSearchTimesOut()
+        {
+            // A meter file that cannot be read makes the device search throw.
+            Environment.SetEnvironmentVariable("TELDALOR_METERS", Path.Combine(dir, "missing.meter"));
+            conn.TimeoutForFindDevices = 300;
+            Assert.Throws<TimeoutException>(() => conn.Find_BLE_Devices());
+        }
+
+        [Fact]
         public void ConnectsDisconnectsAndReconnects()
         {
             GenBpmMeter meter = Bp("");

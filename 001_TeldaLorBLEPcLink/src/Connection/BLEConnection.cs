@@ -155,23 +155,20 @@ namespace TeldaLor.BLE_PcLink.Connection
                                 if (ble_struct2DLL.Count <= 0) return list_tmp;
                             }
                         }
-                        //若是時間超過 timeoutForFindDevices 則中斷
-                        if ((DateTime.Now - date_up).TotalMilliseconds > timeoutForFindDevices)
-                        {
-
-                            lock (ble_struct2DLL_Lock)
-                            {
-                                ble_struct2DLL.Clear();
-                            }
-                            throw new TimeoutException("timeout happen / process time(millisec) : " + (DateTime.Now - date_up).TotalMilliseconds);
-                        }
-
-                        Thread.Sleep(1);
                     }
-                    else
+                    //若是時間超過 timeoutForFindDevices 則中斷
+                    // Checked on every pass, so a search that throws or never finishes ends here too.
+                    if ((DateTime.Now - date_up).TotalMilliseconds > timeoutForFindDevices)
                     {
-                        Thread.Sleep(1);
+
+                        lock (ble_struct2DLL_Lock)
+                        {
+                            ble_struct2DLL.Clear();
+                        }
+                        throw new TimeoutException("timeout happen / process time(millisec) : " + (DateTime.Now - date_up).TotalMilliseconds);
                     }
+
+                    Thread.Sleep(1);
 
                 }
             }
