@@ -99,9 +99,8 @@ namespace TeldaLor.BLE_PcLink.Connection
             Exception re = null;
             byte[] txCmd = MeterCmdUtil.AppendOneByteCheckSumToCmd(txCmdWithoutLastByteCheckSum);
 
-            // If retryTimes is zero or less, nothing is sent and re stays null, so the final throw
-            // has no captured exception.
-            for (int i = 0; i < retryTimes; i++)
+            // The command is sent at least once, also when retryTimes is zero or less.
+            for (int i = 0; i == 0 || i < retryTimes; i++)
             {
                 try
                 { 

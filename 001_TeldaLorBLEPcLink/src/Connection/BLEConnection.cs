@@ -478,9 +478,8 @@ namespace TeldaLor.BLE_PcLink.Connection
 
                 //註冊
                 var status = await formatCharacteristic.WriteClientCharacteristicConfigurationDescriptorAsync(GattClientCharacteristicConfigurationDescriptorValue.Notify);
-                // Only Unreachable counts as a failure here. Any other status still reports a
-                // successful connection.
-                if (status == GattCommunicationStatus.Unreachable)
+                // Any status but Success means notifications are off, so the connection fails.
+                if (status != GattCommunicationStatus.Success)
                 {
                     BLE_struct tmp = new BLE_struct();
                     tmp.CMD = BLE_Result.Connect_BLE_FAIL_Set_notifications;

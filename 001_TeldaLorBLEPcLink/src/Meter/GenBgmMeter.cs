@@ -447,7 +447,8 @@ namespace TeldaLor.BLE_PcLink.Meter
                 dataBuffer[1] = 0x31;
                 dataBuffer[2] = Convert.ToByte((sysFlagOld[2] & ~0x01) + (byte)sysFlag.BGUnit);
 
-                dataBuffer[3] = Convert.ToByte((dataBuffer[2] & ~0x08) + (((byte)sysFlag.TimeExpression) << 3));
+                dataBuffer[2] = Convert.ToByte((dataBuffer[2] & ~0x08) + (((byte)sysFlag.TimeExpression) << 3));
+                dataBuffer[3] = sysFlagOld[3];
 
                 dataBuffer[4] = sysFlagOld[4];
                 dataBuffer[5] = sysFlagOld[5];
@@ -580,6 +581,7 @@ namespace TeldaLor.BLE_PcLink.Meter
 
             byte paraLowByte = 0;
             byte paraHiByte = 1;
+            int tempTimeOut = 0;
             try
             {
                 switch (bloodType)
@@ -617,7 +619,6 @@ namespace TeldaLor.BLE_PcLink.Meter
                 }
                 dataBufferLo[3] = paraLowByte;
                 dataBufferHi[3] = paraHiByte;
-                int tempTimeOut = 0;
                 // Project 4261 must be switched into BGM mode for this read and back to MCU mode
                 // afterwards, with a longer receive timeout.
                 switch (meterInfo.ProjectNo)
@@ -626,8 +627,8 @@ namespace TeldaLor.BLE_PcLink.Meter
                         if (SwitchMode(ModuleModeEnum.BGM))
                         {
                             tempTimeOut = connection.RxTimeoutInMs;
-                            // Original timeout is restored after the read; an exception skips that
-                            // restore but the catch still switches back to MCU.
+                            // Original timeout is restored after the read; on an exception the catch
+                            // switches back to MCU and restores it.
                             connection.RxTimeoutInMs = 1200;
                             recsLo = connection.SendAndReceive(dataBufferLo, 8);
                             if (recsLo != null && recsLo.Length == 8 && recsLo[0] == 0x51
@@ -685,7 +686,10 @@ namespace TeldaLor.BLE_PcLink.Meter
             catch
             {
                 if (meterInfo.ProjectNo == "4261")
+                {
                     SwitchMode(ModuleModeEnum.MCU);
+                    connection.RxTimeoutInMs = tempTimeOut;
+                }
 
                 return false;
             }
