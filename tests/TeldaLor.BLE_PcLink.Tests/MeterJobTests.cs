@@ -68,6 +68,15 @@ namespace TeldaLor.BLE_PcLink.Tests
         }
 
         [Fact]
+        public void FailedDeviceSearchTimesOut()
+        {
+            // A meter file that cannot be read makes the device search throw.
+            Environment.SetEnvironmentVariable("TELDALOR_METERS", Path.Combine(dir, "missing.meter"));
+            conn.TimeoutForFindDevices = 300;
+            Assert.Throws<TimeoutException>(() => conn.Find_BLE_Devices());
+        }
+
+        [Fact]
         public void ConnectsDisconnectsAndReconnects()
         {
             GenBpmMeter meter = Bp("");
@@ -78,6 +87,14 @@ namespace TeldaLor.BLE_PcLink.Tests
             Assert.Equal(new DateTime(2024, 3, 1, 9, 30, 0), meter.GetDateTime());
             conn.DisconnectMeter();
             Assert.Equal("3128", MeterManager.GetConnectedMeter(conn, MeterType.BP, "C4BE84A13128").GetMeterInfo().ProjectNo);
+        }
+
+        [Fact]
+        public void ReconnectsAndSendsAgainWhenTheLinkDrops()
+        {
+            GenBpmMeter meter = Bp("fault=drop\n");
+            Assert.Equal(new DateTime(2024, 3, 1, 9, 30, 0), meter.GetDateTime());
+            Assert.Equal("3128", meter.GetMeterInfo().ProjectNo);
         }
 
         [Fact]

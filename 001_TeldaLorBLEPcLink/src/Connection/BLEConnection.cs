@@ -155,23 +155,20 @@ namespace TeldaLor.BLE_PcLink.Connection
                                 if (ble_struct2DLL.Count <= 0) return list_tmp;
                             }
                         }
-                        //若是時間超過 timeoutForFindDevices 則中斷
-                        if ((DateTime.Now - date_up).TotalMilliseconds > timeoutForFindDevices)
-                        {
-
-                            lock (ble_struct2DLL_Lock)
-                            {
-                                ble_struct2DLL.Clear();
-                            }
-                            throw new TimeoutException("timeout happen / process time(millisec) : " + (DateTime.Now - date_up).TotalMilliseconds);
-                        }
-
-                        Thread.Sleep(1);
                     }
-                    else
+                    //若是時間超過 timeoutForFindDevices 則中斷
+                    // Checked on every pass, so a search that throws or never finishes ends here too.
+                    if ((DateTime.Now - date_up).TotalMilliseconds > timeoutForFindDevices)
                     {
-                        Thread.Sleep(1);
+
+                        lock (ble_struct2DLL_Lock)
+                        {
+                            ble_struct2DLL.Clear();
+                        }
+                        throw new TimeoutException("timeout happen / process time(millisec) : " + (DateTime.Now - date_up).TotalMilliseconds);
                     }
+
+                    Thread.Sleep(1);
 
                 }
             }
@@ -481,9 +478,8 @@ namespace TeldaLor.BLE_PcLink.Connection
 
                 //註冊
                 var status = await formatCharacteristic.WriteClientCharacteristicConfigurationDescriptorAsync(GattClientCharacteristicConfigurationDescriptorValue.Notify);
-                // Only Unreachable counts as a failure here. Any other status still reports a
-                // successful connection.
-                if (status == GattCommunicationStatus.Unreachable)
+                // Any status but Success means notifications are off, so the connection fails.
+                if (status != GattCommunicationStatus.Success)
                 {
                     BLE_struct tmp = new BLE_struct();
                     tmp.CMD = BLE_Result.Connect_BLE_FAIL_Set_notifications;
@@ -571,13 +567,15 @@ namespace TeldaLor.BLE_PcLink.Connection
                             {
                                 // When a write throws, the last connected MAC is reconnected and
                                 // the same command is sent again. checkSele is cleared first so
-                                // ConnectBLE does not disconnect for a different meter.
+                                // ConnectBLE does not disconnect for a different meter. The wait
+                                // releases the lock so ConnectBLE can post its result.
                                 string MAC = checkSele;
                                 checkSele = String.Empty;
+                                conn_FLAG = ConnectBLE_FLAG.none;
                                 Task.Run(() => ConnectBLE(MAC));
                                 while (conn_FLAG == ConnectBLE_FLAG.none)
                                 {
-                                    Thread.Sleep(1);
+                                    Monitor.Wait(ble_struct2DLL_Lock, 1);
                                 }
                                 // The 100 ms wait runs after conn_FLAG leaves none, before the
                                 // status is checked.
