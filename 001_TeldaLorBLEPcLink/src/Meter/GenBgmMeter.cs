@@ -688,7 +688,8 @@ namespace TeldaLor.BLE_PcLink.Meter
                 if (meterInfo.ProjectNo == "4261")
                 {
                     SwitchMode(ModuleModeEnum.MCU);
-                    connection.RxTimeoutInMs = tempTimeOut;
+                    // Zero: the error came before the timeout was changed.
+                    if (tempTimeOut != 0) connection.RxTimeoutInMs = tempTimeOut;
                 }
 
                 return false;
