@@ -178,7 +178,7 @@ Partial Public Class PCLinkLib_Connect
                         bConRes = False
                     End Try
                     If Not bConRes Then
-                        myConn.DisconnectMeter() ' a Connect that returned False may have left the link open
+                        myConn.DisconnectMeter()
                         myConn = New Connection.SiliconLabHIDConnection(MeterVID, MeterPID, Connection.BaudRateType.baudrate9600)
                         myMeter = New Meter.Td4222(myConn, 1, 50, 1000, 1)
                         Try
@@ -219,7 +219,7 @@ Partial Public Class PCLinkLib_Connect
                         myConn.DisconnectMeter()
                     End Try
                     If Not bConRes Then
-                        myConn.DisconnectMeter() ' a Connect that returned False may have left the link open
+                        myConn.DisconnectMeter()
                         myConn = New Connection.SiliconLabHIDConnection(MeterVID, MeterPID, Connection.BaudRateType.baudrate9600)
                         Try
                             myMeter = New Meter.Record.Td3213(myConn, 7, 50, 500, 3)
@@ -244,7 +244,7 @@ Partial Public Class PCLinkLib_Connect
                         bConRes = False
                     End Try
                     If Not bConRes Then
-                        myConn.DisconnectMeter() ' a Connect that returned False may have left the link open
+                        myConn.DisconnectMeter()
                         myConn = New Connection.SiliconLabHIDConnection(MeterVID, MeterPID, Connection.BaudRateType.baudrate9600)
                         myMeter = New Meter.Td3018_527(myConn, 10, 50, 500, 1)
                         Try
@@ -441,7 +441,7 @@ Partial Public Class PCLinkLib_Connect
                             bConRes = False
                         End Try
                         If Not bConRes Then
-                            myRSConn.DisconnectMeter() ' a Connect that returned False may have left the link open
+                            myRSConn.DisconnectMeter()
                             myRSConn = New RS232Connection(sPortName, Connection.BaudRateType.baudrate9600)
                             myMeter = New Meter.Td4222(myRSConn, 1, 50, 1000, iretry)
                             Try
@@ -480,7 +480,7 @@ Partial Public Class PCLinkLib_Connect
                             myRSConn.DisconnectMeter()
                         End Try
                         If Not bConRes Then
-                            myRSConn.DisconnectMeter() ' a Connect that returned False may have left the link open
+                            myRSConn.DisconnectMeter()
                             myRSConn = New RS232Connection(sPortName, Connection.BaudRateType.baudrate9600)
                             Try
                                 myMeter = New Td3213(myRSConn, 7, 50, 500, iretry)
@@ -504,7 +504,7 @@ Partial Public Class PCLinkLib_Connect
                             bConRes = False
                         End Try
                         If Not bConRes Then
-                            myRSConn.DisconnectMeter() ' a Connect that returned False may have left the link open
+                            myRSConn.DisconnectMeter()
                             myRSConn = New RS232Connection(sPortName, Connection.BaudRateType.baudrate9600)
                             myMeter = New Td3018_527(myRSConn, 10, 50, 500, iretry)
                             Try
