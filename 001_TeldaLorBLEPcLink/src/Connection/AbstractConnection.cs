@@ -70,11 +70,11 @@ namespace TeldaLor.BLE_PcLink.Connection
 
                 // Model number is sent as BCD with the low byte first, so byte 3 is printed before
                 // byte 2; bytes 0x12 and 0x34 give "3412".
-                String s = String.Format("{0:X2}", getMeterInfoCmdRecord[3]) + String.Format("{0:X2}", getMeterInfoCmdRecord[2]); // bcd
+                String projectNo = String.Format("{0:X2}", getMeterInfoCmdRecord[3]) + String.Format("{0:X2}", getMeterInfoCmdRecord[2]); // bcd
                 // Type letter counts from 1: a value of 1 gives 'A' and 3 gives 'C'.
-                String s2 = ((char)(64 + getMeterInfoCmdRecord[4])).ToString(); // byte, A=1, B=2, C=3 ....
-                int s3 = (int)getMeterInfoCmdRecord[5]; // byte, for memory size
-                meterInfo = new MeterInfo(s, s2, s3);
+                String subModel = ((char)(64 + getMeterInfoCmdRecord[4])).ToString(); // byte, A=1, B=2, C=3 ....
+                int userNumber = (int)getMeterInfoCmdRecord[5]; // byte, for memory size
+                meterInfo = new MeterInfo(projectNo, subModel, userNumber);
                 return meterInfo;
             }
             catch (Exception e)
