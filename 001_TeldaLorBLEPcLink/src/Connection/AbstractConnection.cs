@@ -73,7 +73,7 @@ namespace TeldaLor.BLE_PcLink.Connection
                 String projectNo = String.Format("{0:X2}", getMeterInfoCmdRecord[3]) + String.Format("{0:X2}", getMeterInfoCmdRecord[2]); // bcd
                 // Type letter counts from 1: a value of 1 gives 'A' and 3 gives 'C'.
                 String subModel = ((char)(64 + getMeterInfoCmdRecord[4])).ToString(); // byte, A=1, B=2, C=3 ....
-                int userNumber = (int)getMeterInfoCmdRecord[5]; // byte, for memory size
+                int userNumber = getMeterInfoCmdRecord[5]; // byte, for memory size
                 meterInfo = new MeterInfo(projectNo, subModel, userNumber);
                 return meterInfo;
             }
