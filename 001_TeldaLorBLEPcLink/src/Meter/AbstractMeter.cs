@@ -70,14 +70,14 @@ namespace TeldaLor.BLE_PcLink.Meter
                 {
                     byte[] rx8Cmd = connection.SendAndReceive(new byte[] { 0x51, 0x24, 0, 0, 0, 0, 0xa3 }, 8);
 
-                    // Reply bytes 3 and 2 form the serial in hex, high byte first, e.g. 0x12 and
+                    // Reply bytes 3 and 2 form the project number in hex, high byte first, e.g. 0x12 and
                     // 0x34 give "1234".
-                    String serialNumber = String.Format("{0:X2}", rx8Cmd[3]) + String.Format("{0:X2}", rx8Cmd[2]);
+                    String projectNo = String.Format("{0:X2}", rx8Cmd[3]) + String.Format("{0:X2}", rx8Cmd[2]);
                     // The type letter is 64 plus the reply byte, so 1 gives "A" and 2 gives "B".
-                    String meterType = "" + (char)(64 + rx8Cmd[4]);
-                    int hyperUser = rx8Cmd[5];
+                    String subModel = "" + (char)(64 + rx8Cmd[4]);
+                    int userNumber = rx8Cmd[5];
 
-                    meterInfo = new MeterInfo(serialNumber, meterType, hyperUser);
+                    meterInfo = new MeterInfo(projectNo, subModel, userNumber);
 
                     log.Debug(meterInfo);
 
