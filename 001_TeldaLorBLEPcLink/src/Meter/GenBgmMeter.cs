@@ -179,8 +179,8 @@ namespace TeldaLor.BLE_PcLink.Meter
 
                     // Project number is built from byte 3 then byte 2 as hex, e.g. 0x42, 0x30
                     // gives "4230".
-                    string str = string.Format("{0:X2}", ver[3]) + string.Format("{0:X2}", ver[2]);
-                    if (str == "0000" || (meterInfo.SubModel.ToUpper() == "D"))
+                    string projectNo = string.Format("{0:X2}", ver[3]) + string.Format("{0:X2}", ver[2]);
+                    if (projectNo == "0000" || (meterInfo.SubModel.ToUpper() == "D"))
                     {
                         if (firstRefIndex == 0xFFFF)
                         {
