@@ -32,7 +32,7 @@ namespace TeldaLor.BLE_PcLink.Connection
         /// </summary>
         internal delegate void returnEvent(byte[] tmp);
 
-        internal event returnEvent rtEvent2;
+        internal event returnEvent rtEvent_RealtimeData;
         internal event returnEvent rtEvent_IRWave;
         internal event returnEvent rtEvent_RWave;
 
@@ -676,8 +676,8 @@ namespace TeldaLor.BLE_PcLink.Connection
                     // events and never reach Receive. Any other value is queued for Receive.
                     if (tmp[1] == 0x61)
                     {
-                        if (rtEvent2 != null)
-                            rtEvent2(tmp);
+                        if (rtEvent_RealtimeData != null)
+                            rtEvent_RealtimeData(tmp);
                     }
                     else if (tmp[1] == 0x60)
                     {

@@ -112,11 +112,11 @@ namespace TeldaLor.BLE_PcLink.Meter
                 byte[] cmd = new byte[] { 0x51, 0x47, 0x00, 0x00, 0x00, 0x00, 0xA3 };
 
                 // Handler is attached before the command is sent, so packets arriving right after
-                // the reply already reach rtEvent3.
+                // the reply already reach rtEvent_RealtimeData.
                 if (Monit_Status == Monitor.Enable)
-                    ((BLEConnection)connection).rtEvent2 += new BLEConnection.returnEvent(rtEvent3);
+                    ((BLEConnection)connection).rtEvent_RealtimeData += new BLEConnection.returnEvent(rtEvent_RealtimeData);
                 else
-                    ((BLEConnection)connection).rtEvent2 -= new BLEConnection.returnEvent(rtEvent3);
+                    ((BLEConnection)connection).rtEvent_RealtimeData -= new BLEConnection.returnEvent(rtEvent_RealtimeData);
 
                 // Disable leaves byte 2 at 0x00, so both directions use the same echo check.
                 if (Monit_Status == Monitor.Enable)
@@ -142,7 +142,7 @@ namespace TeldaLor.BLE_PcLink.Meter
                 // handler.
                 if (tmp == false)
                     if (Monit_Status == Monitor.Enable)
-                        ((BLEConnection)connection).rtEvent2 -= new BLEConnection.returnEvent(rtEvent3);
+                        ((BLEConnection)connection).rtEvent_RealtimeData -= new BLEConnection.returnEvent(rtEvent_RealtimeData);
             }
 
             return tmp;
@@ -151,7 +151,7 @@ namespace TeldaLor.BLE_PcLink.Meter
         /// <summary>
         /// Raw live packets are dropped silently when null or when the checksum fails.
         /// </summary>
-        void rtEvent3(byte[] tmp1)
+        void rtEvent_RealtimeData(byte[] tmp1)
         {
             if (tmp1 != null){
 
