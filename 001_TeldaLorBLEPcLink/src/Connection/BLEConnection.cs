@@ -374,7 +374,7 @@ namespace TeldaLor.BLE_PcLink.Connection
 
 
                 //掃描
-                string MAC_Address = String.Empty;
+                string device_UID = String.Empty;
                 foreach (BLE_devices ble in Device_List)
                 {
                     // The match is a case-insensitive substring test on the full device Id. A MAC
@@ -382,14 +382,14 @@ namespace TeldaLor.BLE_PcLink.Connection
                     // listed device wins.
                     if (ble.UID.ToUpper().Contains(MAC.ToUpper()))
                     {
-                        MAC_Address = ble.UID;
+                        device_UID = ble.UID;
                         break;
                     }
                 }
 
                 // If the meter is not in the cached list, the scan is repeated once, using
                 // find_flag2 so it does not interfere with Find_BLE_Devices.
-                if (MAC_Address == String.Empty)
+                if (device_UID == String.Empty)
                 {
                     try
                     {
@@ -426,7 +426,7 @@ namespace TeldaLor.BLE_PcLink.Connection
                     {
                         if (ble.UID.ToUpper().Contains(MAC.ToUpper()))
                         {
-                            MAC_Address = ble.UID;
+                            device_UID = ble.UID;
                             break;
                         }
                     }
@@ -436,7 +436,7 @@ namespace TeldaLor.BLE_PcLink.Connection
 
 
                 //若是搜不到血糖機
-                if (MAC_Address == String.Empty)
+                if (device_UID == String.Empty)
                 {
                     BLE_struct tmp = new BLE_struct();
                     tmp.CMD = BLE_Result.Connect_BLE_FAIL;
@@ -453,7 +453,7 @@ namespace TeldaLor.BLE_PcLink.Connection
                 }
 
                 //取服務
-                MeterService = await GattDeviceService.FromIdAsync(MAC_Address);
+                MeterService = await GattDeviceService.FromIdAsync(device_UID);
 
                 //若是都取不到 UUID
                 if (MeterService == null)
