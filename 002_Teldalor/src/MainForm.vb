@@ -903,7 +903,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub setComboboxWidth()
 
-        Dim maxLenght As Integer = 0
+        Dim maxLength As Integer = 0
         Dim objg As System.Drawing.Graphics
         objg = Me.CreateGraphics()
         Dim stringSize As New SizeF
@@ -911,8 +911,8 @@ Partial Public Class MainForm
         For Each dr As DataRow In dt_ALL_UserProfile.Rows
 
             stringSize = objg.MeasureString(dr("UserID").ToString, Me.CBox_UserName.Font)
-            If maxLenght < CInt(Fix(stringSize.Width)) Then
-                maxLenght = CInt(Fix(stringSize.Width))
+            If maxLength < CInt(Fix(stringSize.Width)) Then
+                maxLength = CInt(Fix(stringSize.Width))
 
             End If
 
@@ -921,8 +921,8 @@ Partial Public Class MainForm
 
         Me.CBox_UserName.DropDownWidth = Me.CBox_UserName.Width
 
-        If Me.CBox_UserName.DropDownWidth < maxLenght Then
-            Me.CBox_UserName.DropDownWidth = maxLenght
+        If Me.CBox_UserName.DropDownWidth < maxLength Then
+            Me.CBox_UserName.DropDownWidth = maxLength
 
         End If
         Me.CBox_UserName.DropDownWidth += 5

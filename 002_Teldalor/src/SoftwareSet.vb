@@ -345,7 +345,7 @@ Partial Public Class SoftwareSet
     Private Function getConway() As DataTable
 
         Dim DT_conway As New DataTable
-        DT_conway.Columns.Add("Dispaly", GetType(String))
+        DT_conway.Columns.Add("Display", GetType(String))
         DT_conway.Columns.Add("Value", GetType(String))
         DT_conway.Rows.Add(MainForm.rm.GetString("Conway_Wired"), "1")
         DT_conway.Rows.Add(MainForm.rm.GetString("Conway_Wireless"), "2")

@@ -12,7 +12,7 @@ Namespace Global.My_AutoUpdate_TEST
         Private sRemoteUri As String = ""
         Public COMMAND As String = ""
         Private myWebClient As System.Net.WebClient
-        Private LsitOfArgs As List(Of String)
+        Private ListOfArgs As List(Of String)
         Private doc_Update As New XmlDocument
 
         Private HT As New Hashtable
