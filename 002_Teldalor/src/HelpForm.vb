@@ -13,10 +13,10 @@ Public Class HelpForm
     ''' <summary>
     ''' 說明畫面的建構子，傳入語系與主畫面的 Form
     ''' </summary>
-    Public Sub New(ByVal AppLang As String, ByVal tmp As MainForm)
+    Public Sub New(ByVal AppLang As String, ByVal frmMain As MainForm)
         InitializeComponent()
         APPLang = AppLang
-        MF = tmp
+        MF = frmMain
     End Sub
 
 

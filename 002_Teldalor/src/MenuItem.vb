@@ -37,7 +37,7 @@ Public Class MenuItem
     ''' The designer reads and writes the menu type through this property. The click handler uses
     ''' that value to choose the panel.
     ''' </summary>
-    <ComponentModel.DefaultValue(MenuItemType.DownLoadData), ComponentModel.Category("資料")> Public Property MenuItem_Renamed() As MenuItemType
+    <ComponentModel.DefaultValue(MenuItemType.DownLoadData), ComponentModel.Category("資料")> Public Property ItemType() As MenuItemType
         Get
             Return Me.WType
         End Get

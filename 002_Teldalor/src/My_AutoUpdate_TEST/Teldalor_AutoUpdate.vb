@@ -58,9 +58,9 @@ Namespace Global.My_AutoUpdate_TEST
                 If LoadAutoUpdate_EXE() Then
 
                     Try
-                        Dim ff As System.Diagnostics.Process
-                        ff = System.Diagnostics.Process.Start(Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
-                        ff.PriorityBoostEnabled = True
+                        Dim procUpdate As System.Diagnostics.Process
+                        procUpdate = System.Diagnostics.Process.Start(Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
+                        procUpdate.PriorityBoostEnabled = True
                         Return 2
                     Catch err As Exception
                         MessageBox.Show(err.Message)
