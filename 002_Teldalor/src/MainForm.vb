@@ -57,8 +57,8 @@ Partial Public Class MainForm
         End If
 
         '20170717
-        OriginalCulture = New CultureInfo(CultureInfo.CurrentCulture.CompareInfo.Name.ToString(), True)
-        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name.ToString()
+        OriginalCulture = New CultureInfo(CultureInfo.CurrentCulture.CompareInfo.Name, True)
+        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name
 
         ''setpcchartcolor
         MSChart_color.Border_line = Color.Transparent
@@ -197,7 +197,7 @@ Partial Public Class MainForm
 
         Try
             'To set default directory       
-            System.IO.Directory.SetCurrentDirectory(Application.StartupPath.ToString)
+            System.IO.Directory.SetCurrentDirectory(Application.StartupPath)
         Catch
             'To ignore common dialog error
         End Try
@@ -273,7 +273,7 @@ Partial Public Class MainForm
 
         ci = New CultureInfo(assign_System_language, True)
         Threading.Thread.CurrentThread.CurrentCulture = ci
-        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name.ToString()
+        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name
 
         Me.rm = New Resources.ResourceManager("Teldalor.LocalResource.Teldalor", System.Reflection.Assembly.GetExecutingAssembly())
         Me.Text = APP_Title

@@ -50,7 +50,7 @@ Namespace Global.My_AutoUpdate_TEST
 
             Dim sVer As String = HT.Item("Version").ToString()
 
-            Dim sAppVer As String = Application.ProductVersion.ToString()
+            Dim sAppVer As String = Application.ProductVersion
 
             If sVer = sAppVer Then
                 Return 1
