@@ -295,7 +295,6 @@ Partial Public Class MainForm
         Me.btn_MI5_2.Text = Me.rm.GetString("MainForm_MI5_2")
         Me.btn_MI5_3.Text = Me.rm.GetString("MainForm_MI5_3")
 
-        Dim m As New MenuItem
         Me.MI2_0.Text = Me.rm.GetString("MainForm_MI2_0")
         Me.MI3_0.Text = Me.rm.GetString("MainForm_MI3_0")
         Me.MI4_0.Text = Me.rm.GetString("MainForm_MI4_0")
@@ -329,9 +328,7 @@ Partial Public Class MainForm
     ''' 191-wide tile and a 78-wide label give 95 - 39 = 56.
     ''' </summary>
     Private Function setLocation(ByVal PA As Panel, ByVal lb_A As Label) As Integer
-        Dim l As Integer
-        l = PA.Size.Width \ 2 - (lb_A.Size.Width \ 2)
-        Return l
+        Return PA.Size.Width \ 2 - (lb_A.Size.Width \ 2)
     End Function
     ''' <summary>
     ''' Tag holds the UserIDs in the same order as Items, and LoadUserSetting maps SelectedIndex
