@@ -66,23 +66,23 @@ Partial Public Class SoftwareSet
                 ' A bad ID or setting leaves NowSelectUnit empty and the cell starts with no unit.
                 Try
                     Select Case Convert.ToInt32(dr("Value").ToString())
-                        Case 0  'GU
+                        Case GetDBData.MeasureType.Glucose  'GU
                             NowSelectUnit = My.Settings.GlucoseUnit.ToString()
-                        Case 1 'KU
+                        Case GetDBData.MeasureType.Ketone 'KU
                             NowSelectUnit = My.Settings.KetoneUnit.ToString()
-                        Case 2  'cholU
+                        Case GetDBData.MeasureType.CHOL  'cholU
                             NowSelectUnit = My.Settings.CHOLUnit.ToString()
-                        Case 3 'uaU
+                        Case GetDBData.MeasureType.UA 'uaU
                             NowSelectUnit = My.Settings.UAUnit.ToString()
-                        Case 4 'lacu
+                        Case GetDBData.MeasureType.Lactate 'lacu
                             NowSelectUnit = My.Settings.LactateUnit.ToString()
-                        Case 5 'HbU
+                        Case GetDBData.MeasureType.Hb 'HbU
                             NowSelectUnit = My.Settings.HbUnit.ToString()
-                        Case 6 'HctU
+                        Case GetDBData.MeasureType.HCT 'HctU
                             NowSelectUnit = My.Settings.HCTUnit.ToString()
-                        Case 7 'Bp
+                        Case GetDBData.MeasureType.BP 'Bp
                             NowSelectUnit = My.Settings.SBPUnit.ToString()
-                        Case 8 'Irt
+                        Case GetDBData.MeasureType.IRT 'Irt
                             NowSelectUnit = My.Settings.SThermoUnit.ToString()
                     End Select
                 Catch
@@ -371,23 +371,23 @@ Partial Public Class SoftwareSet
             'UI單位
             Dim sTmpNo As String = String.Empty
             Select Case i
-                Case 0 'GU
+                Case GetDBData.MeasureType.Glucose 'GU
                     sTmpNo = "GlucoseUnit"
-                Case 1 'KU
+                Case GetDBData.MeasureType.Ketone 'KU
                     sTmpNo = "KetoneUnit"
-                Case 2 'cholU
+                Case GetDBData.MeasureType.CHOL 'cholU
                     sTmpNo = "CHOLUnit"
-                Case 3 'uaU
+                Case GetDBData.MeasureType.UA 'uaU
                     sTmpNo = "UAUnit"
-                Case 4 'lacu
+                Case GetDBData.MeasureType.Lactate 'lacu
                     sTmpNo = "LactateUnit"
-                Case 5 'HbU
+                Case GetDBData.MeasureType.Hb 'HbU
                     sTmpNo = "HbUnit"
-                Case 6 'HctU
+                Case GetDBData.MeasureType.HCT 'HctU
                     sTmpNo = "HCTUnit"
-                Case 7 'Bp
+                Case GetDBData.MeasureType.BP 'Bp
                     sTmpNo = "BPUnit"
-                Case 8 'Irt
+                Case GetDBData.MeasureType.IRT 'Irt
                     sTmpNo = "IrtUnit"
             End Select
 
