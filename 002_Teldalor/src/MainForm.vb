@@ -57,8 +57,8 @@ Partial Public Class MainForm
         End If
 
         '20170717
-        OriginalCulture = New CultureInfo(CultureInfo.CurrentCulture.CompareInfo.Name.ToString(), True)
-        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name.ToString()
+        OriginalCulture = New CultureInfo(CultureInfo.CurrentCulture.CompareInfo.Name, True)
+        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name
 
         ''setpcchartcolor
         MSChart_color.Border_line = Color.Transparent
@@ -197,7 +197,7 @@ Partial Public Class MainForm
 
         Try
             'To set default directory       
-            System.IO.Directory.SetCurrentDirectory(Application.StartupPath.ToString)
+            System.IO.Directory.SetCurrentDirectory(Application.StartupPath)
         Catch
             'To ignore common dialog error
         End Try
@@ -273,7 +273,7 @@ Partial Public Class MainForm
 
         ci = New CultureInfo(assign_System_language, True)
         Threading.Thread.CurrentThread.CurrentCulture = ci
-        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name.ToString()
+        APPLang = CultureInfo.CurrentCulture.CompareInfo.Name
 
         Me.rm = New Resources.ResourceManager("Teldalor.LocalResource.Teldalor", System.Reflection.Assembly.GetExecutingAssembly())
         Me.Text = APP_Title
@@ -295,7 +295,6 @@ Partial Public Class MainForm
         Me.btn_MI5_2.Text = Me.rm.GetString("MainForm_MI5_2")
         Me.btn_MI5_3.Text = Me.rm.GetString("MainForm_MI5_3")
 
-        Dim m As New MenuItem
         Me.MI2_0.Text = Me.rm.GetString("MainForm_MI2_0")
         Me.MI3_0.Text = Me.rm.GetString("MainForm_MI3_0")
         Me.MI4_0.Text = Me.rm.GetString("MainForm_MI4_0")
@@ -329,9 +328,7 @@ Partial Public Class MainForm
     ''' 191-wide tile and a 78-wide label give 95 - 39 = 56.
     ''' </summary>
     Private Function setLocation(ByVal PA As Panel, ByVal lb_A As Label) As Integer
-        Dim l As Integer
-        l = PA.Size.Width \ 2 - (lb_A.Size.Width \ 2)
-        Return l
+        Return PA.Size.Width \ 2 - (lb_A.Size.Width \ 2)
     End Function
     ''' <summary>
     ''' Tag holds the UserIDs in the same order as Items, and LoadUserSetting maps SelectedIndex
@@ -903,7 +900,7 @@ Partial Public Class MainForm
     ''' </summary>
     Private Sub setComboboxWidth()
 
-        Dim maxLenght As Integer = 0
+        Dim maxLength As Integer = 0
         Dim objg As System.Drawing.Graphics
         objg = Me.CreateGraphics()
         Dim stringSize As New SizeF
@@ -911,8 +908,8 @@ Partial Public Class MainForm
         For Each dr As DataRow In dt_ALL_UserProfile.Rows
 
             stringSize = objg.MeasureString(dr("UserID").ToString, Me.CBox_UserName.Font)
-            If maxLenght < CInt(Fix(stringSize.Width)) Then
-                maxLenght = CInt(Fix(stringSize.Width))
+            If maxLength < CInt(Fix(stringSize.Width)) Then
+                maxLength = CInt(Fix(stringSize.Width))
 
             End If
 
@@ -921,8 +918,8 @@ Partial Public Class MainForm
 
         Me.CBox_UserName.DropDownWidth = Me.CBox_UserName.Width
 
-        If Me.CBox_UserName.DropDownWidth < maxLenght Then
-            Me.CBox_UserName.DropDownWidth = maxLenght
+        If Me.CBox_UserName.DropDownWidth < maxLength Then
+            Me.CBox_UserName.DropDownWidth = maxLength
 
         End If
         Me.CBox_UserName.DropDownWidth += 5

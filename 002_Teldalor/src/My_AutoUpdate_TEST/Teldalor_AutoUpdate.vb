@@ -12,7 +12,7 @@ Namespace Global.My_AutoUpdate_TEST
         Private sRemoteUri As String = ""
         Public COMMAND As String = ""
         Private myWebClient As System.Net.WebClient
-        Private LsitOfArgs As List(Of String)
+        Private ListOfArgs As List(Of String)
         Private doc_Update As New XmlDocument
 
         Private HT As New Hashtable
@@ -50,7 +50,7 @@ Namespace Global.My_AutoUpdate_TEST
 
             Dim sVer As String = HT.Item("Version").ToString()
 
-            Dim sAppVer As String = Application.ProductVersion.ToString()
+            Dim sAppVer As String = Application.ProductVersion
 
             If sVer = sAppVer Then
                 Return 1
@@ -58,9 +58,9 @@ Namespace Global.My_AutoUpdate_TEST
                 If LoadAutoUpdate_EXE() Then
 
                     Try
-                        Dim ff As System.Diagnostics.Process
-                        ff = System.Diagnostics.Process.Start(Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
-                        ff.PriorityBoostEnabled = True
+                        Dim procUpdate As System.Diagnostics.Process
+                        procUpdate = System.Diagnostics.Process.Start(Application.StartupPath + "\Teldalor_AutoUpdate_EXE.exe")
+                        procUpdate.PriorityBoostEnabled = True
                         Return 2
                     Catch err As Exception
                         MessageBox.Show(err.Message)
