@@ -489,14 +489,14 @@ Partial Public Class BGPrintReport
         End If
 
         '2014/12/11 Add
-        Dim fUTarget As Double = Convert.ToDouble(PublicFunction.getUserProfil_TargerRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), True))
+        Dim fUTarget As Double = Convert.ToDouble(PublicFunction.getUserProfile_TargetRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), True))
         ' Targets are converted to Double for the band statistics; the report parameters below
         ' receive the unconverted values.
-        Dim fLTarget As Double = Convert.ToDouble(PublicFunction.getUserProfil_TargerRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), False))
+        Dim fLTarget As Double = Convert.ToDouble(PublicFunction.getUserProfile_TargetRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), False))
 
         '起始目標
-        reportCrystal.SetParameterValue("UTraget", PublicFunction.getUserProfil_TargerRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), True))
-        reportCrystal.SetParameterValue("LTraget", PublicFunction.getUserProfil_TargerRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), False))
+        reportCrystal.SetParameterValue("UTraget", PublicFunction.getUserProfile_TargetRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), True))
+        reportCrystal.SetParameterValue("LTraget", PublicFunction.getUserProfile_TargetRange(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue), False))
         reportCrystal.SetParameterValue("BG_Unit", PublicFunction.getUserSetting_Unit_Name(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue)))
 
         Dim iHBP As Integer = 0

@@ -146,10 +146,10 @@ Public Class BPPrintReport
     ''' and PercentValue give them for glucose.
     ''' </summary>
     Private Sub setReportValue(ByVal report As ReportDocument, ByVal sPrefix As String, ByVal iType As Integer, ByVal values As List(Of Double))
-        Dim fUTarget As Double = Convert.ToDouble(getUserProfil_TargerRange(iType, True))
-        Dim fLTarget As Double = Convert.ToDouble(getUserProfil_TargerRange(iType, False))
-        report.SetParameterValue(sPrefix & "UTraget", getUserProfil_TargerRange(iType, True))
-        report.SetParameterValue(sPrefix & "LTraget", getUserProfil_TargerRange(iType, False))
+        Dim fUTarget As Double = Convert.ToDouble(getUserProfile_TargetRange(iType, True))
+        Dim fLTarget As Double = Convert.ToDouble(getUserProfile_TargetRange(iType, False))
+        report.SetParameterValue(sPrefix & "UTraget", getUserProfile_TargetRange(iType, True))
+        report.SetParameterValue(sPrefix & "LTraget", getUserProfile_TargetRange(iType, False))
         report.SetParameterValue(sPrefix & "Unit", getUserSetting_Unit_Name(iType))
 
         Dim groups As New List(Of List(Of Double)) From {values,

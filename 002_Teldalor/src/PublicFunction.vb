@@ -502,7 +502,7 @@ Module PublicFunction
     ''' <summary>
     ''' The current profile's target in the user's unit, or "0" for a measure with no target.
     ''' </summary>
-    Public Function getUserProfil_TargerRange(ByVal measure As Integer, ByVal isUpper As Boolean) As String
+    Public Function getUserProfile_TargetRange(ByVal measure As Integer, ByVal isUpper As Boolean) As String
         If measure < 0 OrElse measure >= MeasureKeys.Length Then Return "0"
         Dim column As String = getUserProfileLoAndUp(measure, isUpper)
         If Not dr_Now_UserProfile.Table.Columns.Contains(column) Then Return "0"
@@ -510,8 +510,8 @@ Module PublicFunction
     End Function
 
     Public Sub getTarget(ByRef low As Single, ByRef high As Single, ByVal measure As Integer)
-        low = Convert.ToSingle(getUserProfil_TargerRange(measure, False))
-        high = Convert.ToSingle(getUserProfil_TargerRange(measure, True))
+        low = Convert.ToSingle(getUserProfile_TargetRange(measure, False))
+        high = Convert.ToSingle(getUserProfile_TargetRange(measure, True))
     End Sub
 
     Public Function chFormValue_Height_Feet(ByVal cm As Single) As Single

@@ -119,7 +119,7 @@ Public Class UserProfile
                     lb_3_0.Text = dr("Display").ToString
                     lb_3_0.Tag = v.ToString
 
-                    tb_3_2.Text = PublicFunction.getUserProfil_TargerRange(v, True)
+                    tb_3_2.Text = PublicFunction.getUserProfile_TargetRange(v, True)
                     tb_3_2.Tag = v.ToString
                     ' This label mirrors the threshold as "< value". tb_3_2_TextChanged keeps it
                     ' in step while typing.
@@ -131,9 +131,9 @@ Public Class UserProfile
                     lb_1_0.Text = dr("Display").ToString
                     lb_1_0.Tag = v.ToString
 
-                    tb1_1.Text = PublicFunction.getUserProfil_TargerRange(v, False)
+                    tb1_1.Text = PublicFunction.getUserProfile_TargetRange(v, False)
                     tb1_1.Tag = v.ToString
-                    tb1_2.Text = PublicFunction.getUserProfil_TargerRange(v, True)
+                    tb1_2.Text = PublicFunction.getUserProfile_TargetRange(v, True)
                     tb1_2.Tag = v.ToString
                     lb_1_3.Text = PublicFunction.getUserSetting_Unit_Name(v)
                 End If
