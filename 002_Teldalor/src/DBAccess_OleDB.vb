@@ -10,15 +10,15 @@ Public Class DBAccess_OleDB
 	Public Sub New(ByVal OleDbExpressDbName As String)
 		' When a shared connection already exists, OleDbExpressDbName is ignored, so every
 		' instance talks to the database opened first.
-		If (defaultinstinct Is Nothing) = False Then
-			Me.conn = defaultinstinct
+		If (sharedConn Is Nothing) = False Then
+			Me.conn = sharedConn
 			Return
 		End If
         Try
             connStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + OleDbExpressDbName + ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
             conn = New OleDbConnection(connStr)
-			defaultinstinct=Me.conn
-			iInstinct=iInstinct+1
+			sharedConn=Me.conn
+			iConnCount=iConnCount+1
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
         End Try
@@ -86,8 +86,8 @@ Public Class DBAccess_OleDB
     Public Function ExecuteCmdPar(ByVal SQL As String) As Object
         Return ExecuteCmdPar(SQL, Nothing)
     End Function
-	Private Shared defaultinstinct As OleDbConnection
-	Private Shared iInstinct As Integer=0
+	Private Shared sharedConn As OleDbConnection
+	Private Shared iConnCount As Integer=0
     Public Function ExecuteCmdPar(ByVal SQL As String, parameters As OleDbParameterCollection) As OleDbDataReader
         Try
             If conn.State <> ConnectionState.Open Then conn.Open()
@@ -133,8 +133,8 @@ Public Class DBAccess_OleDB
     ''' fresh one.
     ''' </summary>
     Public Sub ClearConnect()
-		If defaultinstinct IsNot Nothing Then defaultinstinct.Close()
-		defaultinstinct=Nothing
+		If sharedConn IsNot Nothing Then sharedConn.Close()
+		sharedConn=Nothing
     End Sub
 
 End Class
