@@ -246,19 +246,19 @@ Public Class DeleteUser
     ''' Shows the pressed image while the mouse button is down. The other handlers restore the
     ''' normal image.
     ''' </summary>
-    Private Sub btn_AddUser_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btn_Cancel.MouseDown, btn_Delete.MouseDown
+    Private Sub btn_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btn_Cancel.MouseDown, btn_Delete.MouseDown
         DirectCast(sender, Button).BackgroundImage = My.Resources.Resources.MSG_Button_Select
     End Sub
 
-    Private Sub btn_AddUser_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.MouseEnter, btn_Delete.MouseEnter
+    Private Sub btn_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.MouseEnter, btn_Delete.MouseEnter
         DirectCast(sender, Button).BackgroundImage = My.Resources.Resources.MSG_Button
     End Sub
 
-    Private Sub btn_AddUser_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.MouseLeave, btn_Delete.MouseLeave
+    Private Sub btn_MouseLeave(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_Cancel.MouseLeave, btn_Delete.MouseLeave
         DirectCast(sender, Button).BackgroundImage = My.Resources.Resources.MSG_Button
     End Sub
 
-    Private Sub btn_AddUser_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btn_Cancel.MouseUp, btn_Delete.MouseUp
+    Private Sub btn_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles btn_Cancel.MouseUp, btn_Delete.MouseUp
         DirectCast(sender, Button).BackgroundImage = My.Resources.Resources.MSG_Button
     End Sub
 End Class
