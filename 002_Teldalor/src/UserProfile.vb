@@ -238,19 +238,19 @@ Public Class UserProfile
     End Sub
 
     ''' <summary>
-    ''' Passes when IsInteger accepts p and either checkUnit_Decimal accepts it for unit p_2 or it
-    ''' is integral. Fails silently when IsInteger rejects p. MSG_Integer is shown only for a
-    ''' non-integral value that the unit does not allow.
+    ''' Passes when IsInteger accepts strValue and either checkUnit_Decimal accepts it for measure
+    ''' iMeasure or it is integral. Fails silently when IsInteger rejects strValue. MSG_Integer is
+    ''' shown only for a non-integral value that the unit does not allow.
     ''' </summary>
-    Private Function check_intFloat(p As String, p_2 As Integer) As Boolean
-        Dim checkAll As Boolean
-        checkAll = PublicFunction.checkUnit_Decimal(p, p_2)
+    Private Function check_intFloat(strValue As String, iMeasure As Integer) As Boolean
+        Dim bDecimalsOK As Boolean
+        bDecimalsOK = PublicFunction.checkUnit_Decimal(strValue, iMeasure)
 
-        Dim tmp As Boolean = False
+        Dim bNumeric As Boolean = False
         Dim bInteger As Boolean = False
-        tmp = PublicFunction.IsInteger(p, bInteger)
-        If tmp = True Then
-            If checkAll = True Then Return True
+        bNumeric = PublicFunction.IsInteger(strValue, bInteger)
+        If bNumeric = True Then
+            If bDecimalsOK = True Then Return True
             If Not bInteger Then
                 MessageBox.Show(MainForm.rm.GetString("MSG_Integer"), MainForm.APP_Title) : Return False
             Else
