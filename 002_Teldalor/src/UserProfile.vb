@@ -100,9 +100,9 @@ Public Class UserProfile
         AddItems(dtBG)
     End Sub
 
-    Private Sub AddItems(ByVal tmp As DataTable)
+    Private Sub AddItems(ByVal dtMeasure As DataTable)
         Dim v, v1, m As Integer '1 or more
-        For Each dr As DataRow In tmp.Rows
+        For Each dr As DataRow In dtMeasure.Rows
             v = Convert.ToInt32(dr("Value").ToString)
             v1 = 1
             ' Value 7 expands into three passes with v = 11, 12 and 13. None of these equals 1, so
