@@ -288,8 +288,8 @@ Public Class UserProfile
     Private Sub TabPage1_Paint(sender As Object, e As PaintEventArgs)
 
     End Sub
-    Private Function Compare2Num(low As String, height As String) As String
-        If Convert.ToSingle(low) > Convert.ToSingle(height) Then
+    Private Function Compare2Num(low As String, high As String) As String
+        If Convert.ToSingle(low) > Convert.ToSingle(high) Then
             Return MainForm.rm.GetString("MSG_Upper_Lower")
         Else
             Return ""
