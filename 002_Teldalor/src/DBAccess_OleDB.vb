@@ -27,10 +27,10 @@ Public Class DBAccess_OleDB
     Public Function GetDataTable(ByVal SQL As String) As DataTable
         Try
             Dim dt As New DataTable
-            Dim cmd As OleDbDataAdapter = New OleDbDataAdapter(SQL, conn)
+            Dim da As OleDbDataAdapter = New OleDbDataAdapter(SQL, conn)
 			
             dt.Clear()
-            cmd.Fill(dt)
+            da.Fill(dt)
             Return dt
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)

@@ -48,8 +48,8 @@ Friend Class DBobj
     Public Function GetDataTable(ByVal SQL As String) As DataTable
         Try
             Dim dt As New DataTable
-            Dim cmd As OleDbDataAdapter = New OleDbDataAdapter(SQL, objConn)
-            cmd.Fill(dt)
+            Dim da As OleDbDataAdapter = New OleDbDataAdapter(SQL, objConn)
+            da.Fill(dt)
             Return dt
         Catch ex As Exception
             Return Nothing
