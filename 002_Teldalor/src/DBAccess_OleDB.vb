@@ -75,8 +75,7 @@ Public Class DBAccess_OleDB
 					cmd.Parameters.AddWithValue(parameter.ParameterName, parameter.Value)
                 Next
 			End If
-            Dim iCount As Integer = cmd.ExecuteNonQuery()
-            Return iCount
+            Return cmd.ExecuteNonQuery()
         Catch ex As Exception
             MsgBox("OleDB" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
             Return 0
@@ -102,10 +101,7 @@ Public Class DBAccess_OleDB
 			
 			' The open reader keeps the shared connection busy, so the caller must close it before
 			' another command runs.
-			Dim reader As OleDbDataReader = cmd.ExecuteReader()
-			
-
-            Return reader
+			Return cmd.ExecuteReader()
 			
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
@@ -115,13 +111,11 @@ Public Class DBAccess_OleDB
 
     Public Function ExecuteScalar(ByVal SQL As String) As String
         Try
-            Dim strNo As String = ""
             If conn.State <> ConnectionState.Open Then conn.Open()
 
             Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
             ' A query that returns no row gives an empty string.
-            strNo = Convert.ToString(cmd.ExecuteScalar())
-            Return strNo
+            Return Convert.ToString(cmd.ExecuteScalar())
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
             Return Nothing

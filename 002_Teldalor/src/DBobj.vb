@@ -214,9 +214,7 @@ Friend Class DBobj
                 Next
             End If
 
-            Dim reader As OleDbDataReader = cmd.ExecuteReader()
-
-            Return reader
+            Return cmd.ExecuteReader()
 
         Catch ex As Exception
             DisConnetDB()
