@@ -1,4 +1,4 @@
--- Tables and first rows of TeldalorData\Result.teldalor (SQLite dialect; the OleDb stand-in runs this
+-- Tables and first rows of TeldalorData\Result.teldalor (SQLite dialect; the OleDb layer runs this
 -- file when the database file does not exist yet).
 -- Unit codes: 1 mg/dL, 2 mmol/L, 4 umol/L, 8 g/dL, 16 %, 32 mmHg, 128 C, 256 F, 512 cm, 1024 ft/in,
 -- 2048 kg, 4096 lb. Show masks: MPShow bit n = measure n (0 glucose, 1 ketone, 2 CHOL, 3 UA,
