@@ -25,7 +25,7 @@ Friend Class DBobj
     ''' <summary>
     ''' Reports failure as False instead of throwing, so callers must check the result.
     ''' </summary>
-    Public Function ConnetDB() As Boolean
+    Public Function ConnectDB() As Boolean
         Try
             objConn.Open()
             Return True
@@ -34,7 +34,7 @@ Friend Class DBobj
         End Try
     End Function
 	
-    Public Function DisConnetDB() As Boolean
+    Public Function DisConnectDB() As Boolean
         Try
             If (objConn.State <> ConnectionState.Closed) Then objConn.Close()
             Return True
@@ -200,7 +200,7 @@ Friend Class DBobj
 	
     ''' <summary>
     ''' Leaves the connection open so the reader stays usable. The caller closes the reader and then
-    ''' calls DisConnetDB. A failed command closes the connection and returns Nothing.
+    ''' calls DisConnectDB. A failed command closes the connection and returns Nothing.
     ''' </summary>
     Public Function ExecuteCmdPar(ByVal SQL As String, ByVal parameters As OleDbParameterCollection) As OleDbDataReader
         Try
@@ -217,7 +217,7 @@ Friend Class DBobj
             Return cmd.ExecuteReader()
 
         Catch ex As Exception
-            DisConnetDB()
+            DisConnectDB()
             Return Nothing
         End Try
     End Function
