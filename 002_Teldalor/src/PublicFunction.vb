@@ -191,7 +191,7 @@ Module PublicFunction
                                          Convert.ToInt32(dr("PParasType")), Convert.ToInt32(dr("PParasSubType")), Convert.ToDouble(dr("PValue1")))) > 0
     End Function
 
-    Public Function AddRecoed2DB(ByVal dr As DataRow, ByVal UserNo As String, ByVal MeterNo As String, ByVal tDate As String) As Boolean
+    Public Function AddRecord2DB(ByVal dr As DataRow, ByVal UserNo As String, ByVal MeterNo As String, ByVal tDate As String) As Boolean
         Return ExecPar("INSERT INTO MResult (UserNo, MeterNo, MDate, MTime, PParasType, PParasSubType, PValue1, PValue2, PValue3, PMeterSlotType, PAPSlot, SMPType, SValue1, PMeasuredStatus, SMeasuredStatus, [Note], SaveDTime) VALUES (?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?, ?)",
                        Convert.ToInt32(UserNo), Convert.ToInt32(MeterNo), dr("MDate").ToString, dr("MTime").ToString,
                        Convert.ToInt32(dr("PParasType")), Convert.ToInt32(dr("PParasSubType")),

@@ -175,7 +175,7 @@ Public Class UC_Download_Step3
                 ' blank.
                 If PublicFunction.ifDataExist(dr, PublicFunction.dr_Now_UserProfile("UserNo").ToString(), sMeterNo) = True Then
                     StateStr = MainForm.rm.GetString("SExist")
-                ElseIf PublicFunction.AddRecoed2DB(dr, PublicFunction.dr_Now_UserProfile("UserNo").ToString(), sMeterNo, sTDate) Then
+                ElseIf PublicFunction.AddRecord2DB(dr, PublicFunction.dr_Now_UserProfile("UserNo").ToString(), sMeterNo, sTDate) Then
 
                     StateStr = MainForm.rm.GetString("SSaved")
                 End If

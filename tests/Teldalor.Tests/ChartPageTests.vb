@@ -33,7 +33,7 @@ Public Class ChartPageTests
         For Each c As String In {"MDate", "MTime", "PParasType", "PParasSubType", "PValue1", "PValue2", "PValue3", "PMeterSlotType", "PMeasuredStatus", "SMPType", "SValue1", "SMeasuredStatus", "PAPSlot", "Note"}
             dt.Columns.Add(c)
         Next
-        Assert.True(PublicFunction.AddRecoed2DB(dt.Rows.Add(values.Concat({"0", ""}).ToArray()), userNo, "1", "2024/03/01 10:00:00"))
+        Assert.True(PublicFunction.AddRecord2DB(dt.Rows.Add(values.Concat({"0", ""}).ToArray()), userNo, "1", "2024/03/01 10:00:00"))
     End Sub
 
     ''' <summary>

@@ -53,7 +53,7 @@ Public Class PrintReportTests
         Next
         Dim mDate As String = New Date(2024, 3, 1).AddDays(PublicFunction.findData_MResult("").Rows.Count).ToString("yyyy/MM/dd")
         Dim r As DataRow = dt.Rows.Add(mDate, "08:15", pType, "0", v1, v2, v3, "0", "0", "0", "0", "", status, "3")
-        Assert.True(PublicFunction.AddRecoed2DB(r, PublicFunction.dr_Now_UserProfile("UserNo").ToString, meterNo, "2024/04/01 10:00:00"))
+        Assert.True(PublicFunction.AddRecord2DB(r, PublicFunction.dr_Now_UserProfile("UserNo").ToString, meterNo, "2024/04/01 10:00:00"))
     End Sub
 
     ''' <summary>

@@ -93,7 +93,7 @@ Public Class DatabaseTests
         Dim no As String = user("UserNo").ToString
         Dim reading As DataRow = Downloaded("2024/03/05", "126")
         Assert.False(PublicFunction.ifDataExist(reading, no, "1"))
-        Assert.True(PublicFunction.AddRecoed2DB(reading, no, "1", "2024/03/06 10:00:00"))
+        Assert.True(PublicFunction.AddRecord2DB(reading, no, "1", "2024/03/06 10:00:00"))
         Assert.True(PublicFunction.ifDataExist(reading, no, "1"))
         Assert.False(PublicFunction.ifDataExist(reading, no, "2"))
 
@@ -114,8 +114,8 @@ Public Class DatabaseTests
     Public Sub DeletingAUserRemovesOnlyTheirReadings()
         Dim a As String = AddUser("A1")("UserNo").ToString
         Dim b As String = AddUser("B2")("UserNo").ToString
-        PublicFunction.AddRecoed2DB(Downloaded("2024/03/05", "126"), a, "1", "2024/03/06 10:00:00")
-        PublicFunction.AddRecoed2DB(Downloaded("2024/03/05", "99"), b, "1", "2024/03/06 10:00:00")
+        PublicFunction.AddRecord2DB(Downloaded("2024/03/05", "126"), a, "1", "2024/03/06 10:00:00")
+        PublicFunction.AddRecord2DB(Downloaded("2024/03/05", "99"), b, "1", "2024/03/06 10:00:00")
 
         PublicFunction.delMResultbyUserNo(a)
         PublicFunction.delUserProfile(a)

@@ -49,7 +49,7 @@ Public Class ResultListTests
         For Each c As String In {"MDate", "MTime", "PParasType", "PParasSubType", "PValue1", "PValue2", "PValue3", "PMeterSlotType", "PAPSlot", "SMPType", "SValue1", "Note", "PMeasuredStatus", "SMeasuredStatus"}
             dt.Columns.Add(c)
         Next
-        Assert.True(PublicFunction.AddRecoed2DB(dt.Rows.Add(mDate, mTime, type, subType, v1, v2, v3, slot, "0", "0", "0", "", "0", "3"),
+        Assert.True(PublicFunction.AddRecord2DB(dt.Rows.Add(mDate, mTime, type, subType, v1, v2, v3, slot, "0", "0", "0", "", "0", "3"),
                     If(userNo, PublicFunction.dr_Now_UserProfile("UserNo").ToString), PublicFunction.getMeterNo("TD1261"), "2024/03/10 10:00:00"))
     End Sub
 

@@ -266,7 +266,7 @@ Public Class UserJobTests
             reading.Columns.Add(c)
         Next
         reading.Rows.Add("2024/03/05", "07:30", "0", "0", "126", "0", "0", "1", "2", "0", "0", "", "0", "3")
-        PublicFunction.AddRecoed2DB(reading.Rows(0), anna, "1", "2024/03/06 10:00:00")
+        PublicFunction.AddRecord2DB(reading.Rows(0), anna, "1", "2024/03/06 10:00:00")
         Dim tick As Action(Of Form, Integer) = Sub(d, i) Press(d, "gvUserID_CellContentClick", New DataGridViewCellEventArgs(0, i))
 
         Answer(Sub() Press(main, "Label3_Click"),
