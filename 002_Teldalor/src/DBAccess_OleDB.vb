@@ -10,15 +10,15 @@ Public Class DBAccess_OleDB
 	Public Sub New(ByVal OleDbExpressDbName As String)
 		' When a shared connection already exists, OleDbExpressDbName is ignored, so every
 		' instance talks to the database opened first.
-		If (defaultinstinct Is Nothing) = False Then
-			Me.conn = defaultinstinct
+		If (sharedConn Is Nothing) = False Then
+			Me.conn = sharedConn
 			Return
 		End If
         Try
             connStr = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" + OleDbExpressDbName + ";Persist Security Info=True;Jet OLEDB:Database Password=<DB_PASSWORD>"
             conn = New OleDbConnection(connStr)
-			defaultinstinct=Me.conn
-			iInstinct=iInstinct+1
+			sharedConn=Me.conn
+			iConnCount=iConnCount+1
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
         End Try
@@ -27,10 +27,10 @@ Public Class DBAccess_OleDB
     Public Function GetDataTable(ByVal SQL As String) As DataTable
         Try
             Dim dt As New DataTable
-            Dim cmd As OleDbDataAdapter = New OleDbDataAdapter(SQL, conn)
+            Dim da As OleDbDataAdapter = New OleDbDataAdapter(SQL, conn)
 			
             dt.Clear()
-            cmd.Fill(dt)
+            da.Fill(dt)
             Return dt
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
@@ -75,8 +75,7 @@ Public Class DBAccess_OleDB
 					cmd.Parameters.AddWithValue(parameter.ParameterName, parameter.Value)
                 Next
 			End If
-            Dim iCount As Integer = cmd.ExecuteNonQuery()
-            Return iCount
+            Return cmd.ExecuteNonQuery()
         Catch ex As Exception
             MsgBox("OleDB" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
             Return 0
@@ -86,8 +85,8 @@ Public Class DBAccess_OleDB
     Public Function ExecuteCmdPar(ByVal SQL As String) As Object
         Return ExecuteCmdPar(SQL, Nothing)
     End Function
-	Private Shared defaultinstinct As OleDbConnection
-	Private Shared iInstinct As Integer=0
+	Private Shared sharedConn As OleDbConnection
+	Private Shared iConnCount As Integer=0
     Public Function ExecuteCmdPar(ByVal SQL As String, parameters As OleDbParameterCollection) As OleDbDataReader
         Try
             If conn.State <> ConnectionState.Open Then conn.Open()
@@ -102,10 +101,7 @@ Public Class DBAccess_OleDB
 			
 			' The open reader keeps the shared connection busy, so the caller must close it before
 			' another command runs.
-			Dim reader As OleDbDataReader = cmd.ExecuteReader()
-			
-
-            Return reader
+			Return cmd.ExecuteReader()
 			
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
@@ -115,13 +111,11 @@ Public Class DBAccess_OleDB
 
     Public Function ExecuteScalar(ByVal SQL As String) As String
         Try
-            Dim strNo As String = ""
             If conn.State <> ConnectionState.Open Then conn.Open()
 
             Dim cmd As OleDbCommand = New OleDbCommand(SQL, conn)
             ' A query that returns no row gives an empty string.
-            strNo = Convert.ToString(cmd.ExecuteScalar())
-            Return strNo
+            Return Convert.ToString(cmd.ExecuteScalar())
         Catch ex As Exception
             MsgBox("OleDB:" + ex.Message, MsgBoxStyle.Critical, MainForm.APP_Title)
             Return Nothing
@@ -133,8 +127,8 @@ Public Class DBAccess_OleDB
     ''' fresh one.
     ''' </summary>
     Public Sub ClearConnect()
-		If defaultinstinct IsNot Nothing Then defaultinstinct.Close()
-		defaultinstinct=Nothing
+		If sharedConn IsNot Nothing Then sharedConn.Close()
+		sharedConn=Nothing
     End Sub
 
 End Class

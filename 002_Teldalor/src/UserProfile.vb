@@ -100,9 +100,9 @@ Public Class UserProfile
         AddItems(dtBG)
     End Sub
 
-    Private Sub AddItems(ByVal tmp As DataTable)
+    Private Sub AddItems(ByVal dtMeasure As DataTable)
         Dim v, v1, m As Integer '1 or more
-        For Each dr As DataRow In tmp.Rows
+        For Each dr As DataRow In dtMeasure.Rows
             v = Convert.ToInt32(dr("Value").ToString)
             v1 = 1
             ' Value 7 expands into three passes with v = 11, 12 and 13. None of these equals 1, so
@@ -119,7 +119,7 @@ Public Class UserProfile
                     lb_3_0.Text = dr("Display").ToString
                     lb_3_0.Tag = v.ToString
 
-                    tb_3_2.Text = PublicFunction.getUserProfil_TargerRange(v, True)
+                    tb_3_2.Text = PublicFunction.getUserProfile_TargetRange(v, True)
                     tb_3_2.Tag = v.ToString
                     ' This label mirrors the threshold as "< value". tb_3_2_TextChanged keeps it
                     ' in step while typing.
@@ -131,9 +131,9 @@ Public Class UserProfile
                     lb_1_0.Text = dr("Display").ToString
                     lb_1_0.Tag = v.ToString
 
-                    tb1_1.Text = PublicFunction.getUserProfil_TargerRange(v, False)
+                    tb1_1.Text = PublicFunction.getUserProfile_TargetRange(v, False)
                     tb1_1.Tag = v.ToString
-                    tb1_2.Text = PublicFunction.getUserProfil_TargerRange(v, True)
+                    tb1_2.Text = PublicFunction.getUserProfile_TargetRange(v, True)
                     tb1_2.Tag = v.ToString
                     lb_1_3.Text = PublicFunction.getUserSetting_Unit_Name(v)
                 End If
@@ -238,19 +238,19 @@ Public Class UserProfile
     End Sub
 
     ''' <summary>
-    ''' Passes when IsInteger accepts p and either checkUnit_Decimal accepts it for unit p_2 or it
-    ''' is integral. Fails silently when IsInteger rejects p. MSG_Integer is shown only for a
-    ''' non-integral value that the unit does not allow.
+    ''' Passes when IsInteger accepts strValue and either checkUnit_Decimal accepts it for measure
+    ''' iMeasure or it is integral. Fails silently when IsInteger rejects strValue. MSG_Integer is
+    ''' shown only for a non-integral value that the unit does not allow.
     ''' </summary>
-    Private Function check_intFloat(p As String, p_2 As Integer) As Boolean
-        Dim checkAll As Boolean
-        checkAll = PublicFunction.checkUnit_Decimal(p, p_2)
+    Private Function check_intFloat(strValue As String, iMeasure As Integer) As Boolean
+        Dim bDecimalsOK As Boolean
+        bDecimalsOK = PublicFunction.checkUnit_Decimal(strValue, iMeasure)
 
-        Dim tmp As Boolean = False
+        Dim bNumeric As Boolean = False
         Dim bInteger As Boolean = False
-        tmp = PublicFunction.IsInteger(p, bInteger)
-        If tmp = True Then
-            If checkAll = True Then Return True
+        bNumeric = PublicFunction.IsInteger(strValue, bInteger)
+        If bNumeric = True Then
+            If bDecimalsOK = True Then Return True
             If Not bInteger Then
                 MessageBox.Show(MainForm.rm.GetString("MSG_Integer"), MainForm.APP_Title) : Return False
             Else
@@ -288,8 +288,8 @@ Public Class UserProfile
     Private Sub TabPage1_Paint(sender As Object, e As PaintEventArgs)
 
     End Sub
-    Private Function Compare2Num(low As String, height As String) As String
-        If Convert.ToSingle(low) > Convert.ToSingle(height) Then
+    Private Function Compare2Num(low As String, high As String) As String
+        If Convert.ToSingle(low) > Convert.ToSingle(high) Then
             Return MainForm.rm.GetString("MSG_Upper_Lower")
         Else
             Return ""
