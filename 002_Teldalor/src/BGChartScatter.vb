@@ -60,7 +60,7 @@ Public Class BGChartScatter
 
         ' Every query is limited to the records of the current user's UserNo.
         sCommand = " where UserNo = " & dr_Now_UserProfile("UserNo").ToString()
-        sCommand = sCommand & " and (PParasType = 3 or PParasType = " & 0 & ")"
+        sCommand = sCommand & " and (PParasType = 3 or PParasType = " & ParasType.BG & ")"
 
         ' 99 means all types. Any other value is turned into the stored subtype code by
         ' DB_MP_Convert2_DLL, while the chart code below keeps using the raw combo value.
@@ -109,7 +109,7 @@ Public Class BGChartScatter
         For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next
         panel1.Controls.Clear()
 
-        Dim sP1Para As String = getParasTypeName2(0, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
+        Dim sP1Para As String = getParasTypeName2(ParasType.BG, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
 
         fTargetLow = 0
         fTargetHigh = 0

@@ -143,7 +143,7 @@ Public Class BGDataList
         BGDataGridView1.Columns.Item("MR_Date").DefaultCellStyle.Format = MainForm.sDateFormat
         BGDataGridView1.Columns.Item("MR_Time").DefaultCellStyle.Format = MainForm.sTimeFormat
 
-        sSqlQueryString = " where UserNo = " & dr_Now_UserProfile.Item("UserNo").ToString & " and (PParasType = 3 or PParasType = " & 0 & ")"
+        sSqlQueryString = " where UserNo = " & dr_Now_UserProfile.Item("UserNo").ToString & " and (PParasType = 3 or PParasType = " & ParasType.BG & ")"
         If Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue) <> 99 Then
             sSqlQueryString &= " and PParasSubType = " & DB_MP_Convert2_DLL(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
         End If

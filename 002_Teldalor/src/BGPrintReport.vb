@@ -43,7 +43,7 @@ Partial Public Class BGPrintReport
             Dim qrySlot As Integer = Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue)
 
             ' Only parameter types 0 and 3 for the current user are read.
-            Dim wherePhrase As String = " where UserNo = " & PublicFunction.dr_Now_UserProfile("UserNo").ToString & " and (PParasType = 3 or PParasType = " & 0 & ")"
+            Dim wherePhrase As String = " where UserNo = " & PublicFunction.dr_Now_UserProfile("UserNo").ToString & " and (PParasType = 3 or PParasType = " & PublicFunction.ParasType.BG & ")"
 
             ' A value of 99 means ALL and adds no subtype filter.
             If Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue) <> 99 Then '等於99代表選ALL
@@ -104,7 +104,7 @@ Partial Public Class BGPrintReport
             Dim stChartData As stTOchart = oConvert.setSource2MP(findData)
 
             Dim unitName As String = PublicFunction.getUserSetting_Unit_Name(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
-            Dim paraName As String = PublicFunction.getParasTypeName2(0, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
+            Dim paraName As String = PublicFunction.getParasTypeName2(PublicFunction.ParasType.BG, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
             Dim Ftarget As Single = 0
             Dim Ltarget As Single = 0
             ' Ftarget and Ltarget are filled ByRef for the current test type and drawn as the

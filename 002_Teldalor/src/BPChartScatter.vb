@@ -25,7 +25,7 @@ Public Class BPChartScatter
         End If
         Cursor = Cursors.WaitCursor
 
-        Dim Chart As TrendChart = getChart(BPDataCondition1.findData(1, "MDate Asc,MTime Asc"), BPDataCondition1)
+        Dim Chart As TrendChart = getChart(BPDataCondition1.findData(ParasType.BP, "MDate Asc,MTime Asc"), BPDataCondition1)
         ' Each query replaces the previous chart.
         For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next
         panel1.Controls.Clear()
@@ -43,7 +43,7 @@ Public Class BPChartScatter
     ''' </summary>
     Friend Shared Function getChart(ByVal MResultData As DataTable, ByVal Condition As BPDataCondition) As TrendChart
         Dim bpOutput As stTOchart = New Record2CarolChart().setSource2BP(MResultData)
-        Dim BP_Unit As String = getUserSetting_Unit_Name(7)
+        Dim BP_Unit As String = getUserSetting_Unit_Name(GetDBData.MeasureType.BP)
         Dim BP_Para As String = MainForm.rm.GetString("BP")
         Dim Chart As TrendChart
 

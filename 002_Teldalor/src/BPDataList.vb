@@ -7,7 +7,7 @@ Public Class BPDataList
     ''' <summary>
     ''' PParasType of the listed readings: 1 blood pressure, 2 thermometer.
     ''' </summary>
-    Protected iParasType As Integer = 1
+    Protected iParasType As Integer = ParasType.BP
     Dim UserID As String = ""
     Dim UserName As String = ""
 
@@ -33,7 +33,7 @@ Public Class BPDataList
     ''' Adds the value columns that stand between Time and Note, in the user's BP unit.
     ''' </summary>
     Protected Overridable Sub addValueColumns()
-        Dim sUnit As String = " (" & getUserSetting_Unit_Name(7) & ")"
+        Dim sUnit As String = " (" & getUserSetting_Unit_Name(GetDBData.MeasureType.BP) & ")"
         DataGridView1.Columns.Add("MR_Sys", MainForm.Default.rm.GetString("DataGridView_Sys") & sUnit)
         DataGridView1.Columns.Add("MR_Dia", MainForm.Default.rm.GetString("DataGridView_Dia") & sUnit)
         DataGridView1.Columns.Add("MR_Pulse", MainForm.Default.rm.GetString("Pulse"))

@@ -7,7 +7,7 @@ Public Class BPPrintReport
     ''' <summary>
     ''' PParasType of the reported readings: 1 blood pressure, 2 thermometer.
     ''' </summary>
-    Protected iParasType As Integer = 1
+    Protected iParasType As Integer = ParasType.BP
     ''' <summary>
     ''' The resource key of the reported parameter, and its type for the chart's unit and band.
     ''' </summary>

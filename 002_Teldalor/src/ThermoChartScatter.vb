@@ -37,7 +37,7 @@ Public Class ThermoChartScatter
         Dim QueryString As String
         QueryString = " where UserNo = " &
                     dr_Now_UserProfile.Item("UserNo").ToString &
-                    " and PParasType = " & 2
+                    " and PParasType = " & ParasType.IRT
         If Convert.ToInt16(ThermoDataCondition1.CB_DataRange.SelectedValue()) <> 99 Then
             ' The en-US culture keeps the "/" in the format literal; under another culture the
             ' custom format would emit that culture's date separator. Both ends are inclusive.
@@ -75,7 +75,7 @@ Public Class ThermoChartScatter
 
         Dim bpOutput As stTOchart = R2CC.setSource2IRT(MResultData)
 
-        Dim T_Unit As String = getUserSetting_Unit_Name(8)
+        Dim T_Unit As String = getUserSetting_Unit_Name(GetDBData.MeasureType.IRT)
         ' Each query replaces the previous chart; without the clear, new charts would pile up in
         ' the panel.
         For Each oldChart As Control In panel1.Controls.Cast(Of Control).ToArray() : oldChart.Dispose() : Next

@@ -7,14 +7,14 @@ Public Class ThermoDataList
 
     Public Sub New()
         MyBase.New()
-        iParasType = 2
+        iParasType = ParasType.IRT
     End Sub
 
     ''' <summary>
     ''' One value column, MR_Value1, which ThermoResultEditForm1 reads.
     ''' </summary>
     Protected Overrides Sub addValueColumns()
-        DataGridView1.Columns.Add("MR_Value1", MainForm.Default.rm.GetString("DownLoad_DataGridView_Value") & " (" & getUserSetting_Unit_Name(8) & ")")
+        DataGridView1.Columns.Add("MR_Value1", MainForm.Default.rm.GetString("DownLoad_DataGridView_Value") & " (" & getUserSetting_Unit_Name(GetDBData.MeasureType.IRT) & ")")
     End Sub
 
     ''' <summary>

@@ -7,7 +7,7 @@ Public Class ThermoPrintReport
 
     Public Sub New()
         MyBase.New()
-        iParasType = 2
+        iParasType = ParasType.IRT
         sParaKey = "Thermo"
         iChartType = GetDBData.MeasureType.IRT
         sValueNames = New String() {"Value1"}
