@@ -128,7 +128,7 @@ Partial Public Class BGPrintReport
                     folChart.setSlotName(New String() {MainForm.Default.rm.GetString("Gen"), MainForm.Default.rm.GetString("AC"), MainForm.Default.rm.GetString("PC")})
                     folChart.setHiLoName(New String() {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
                     folChart.setAxisTitle(BgDataCondition1.ChartGroupComboBox1.ComboBox1.Text.ToString, 0, 3, 0, 0, paraName & " (" & unitName & ")", 0, 0, 0, 0)
-                    folChart.setAxisTitle_Orientation(CType(1, PCLinkMSChart.PublicFunction.ChartOrientation), CType(3, PCLinkMSChart.PublicFunction.ChartOrientation))
+                    folChart.setAxisTitle_Orientation(PCLinkMSChart.PublicFunction.ChartOrientation.chartVertic, PCLinkMSChart.PublicFunction.ChartOrientation.chartHorizontal0)
                     folChart.setShowP1Para = paraName  '要畫限範用的線才做
                     folChart.setPara1TargetRange(Ftarget, Ltarget, paraName & " " & MainForm.Default.rm.GetString("TargetRange"))
 
@@ -143,35 +143,35 @@ Partial Public Class BGPrintReport
                                 ' Only this date-based chart takes the From/To span; the
                                 ' time-of-day and weekday charts below ignore chartFromDate and
                                 ' chartEndDate.
-                                folChart.ExeQuery(CType(0, LTParaEnum), chartFromDate, chartEndDate, CType(0, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, chartFromDate, chartEndDate, MPUnitEnum.mg_dL, unitName, True)
                             Else
-                                folChart.ExeQuery(CType(0, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
                             End If
 
                         Case 1 'KET
-                            folChart.ExeQuery(CType(1, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Ketone, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
                         Case 2 'CHOL
                             If My.Settings.CHOLUnit = 1 Then
-                                folChart.ExeQuery(CType(2, LTParaEnum), chartFromDate, chartEndDate, CType(0, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, chartFromDate, chartEndDate, MPUnitEnum.mg_dL, unitName, True)
                             Else
-                                folChart.ExeQuery(CType(2, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
 
                             End If
 
                         Case 3 'UA
                             If My.Settings.UAUnit = 1 Then
-                                folChart.ExeQuery(CType(3, LTParaEnum), chartFromDate, chartEndDate, CType(0, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, chartFromDate, chartEndDate, MPUnitEnum.mg_dL, unitName, True)
                             Else
-                                folChart.ExeQuery(CType(3, LTParaEnum), chartFromDate, chartEndDate, CType(2, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, chartFromDate, chartEndDate, MPUnitEnum.umol_L, unitName, True)
                             End If
                         Case 4 'HGB
-                            folChart.ExeQuery(CType(4, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Lactate, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
                         Case 5 'BP
                             '收縮壓/舒張壓 心跳
-                            folChart.ExeQuery(CType(5, LTParaEnum), chartFromDate, chartEndDate, CType(3, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Hematocrit, chartFromDate, chartEndDate, MPUnitEnum.Percent, unitName, True)
                         Case 6 '血氧
                             '含氧 心跳
-                            folChart.ExeQuery(CType(6, LTParaEnum), chartFromDate, chartEndDate, CType(4, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Hemoglobin, chartFromDate, chartEndDate, MPUnitEnum.g_dL, unitName, True)
 
                     End Select
 
@@ -192,44 +192,44 @@ Partial Public Class BGPrintReport
                     folChart.setSlotName(New String() {MainForm.Default.rm.GetString("Gen"), MainForm.Default.rm.GetString("AC"), MainForm.Default.rm.GetString("PC")})
                     folChart.setHiLoName(New String() {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
                     folChart.setAxisTitle(BgDataCondition1.ChartGroupComboBox1.ComboBox1.Text.ToString, 0, 3, 0, 0, paraName & " (" & unitName & ")", 0, 0, 0, 0)
-                    folChart.setAxisTitle_Orientation(CType(1, PCLinkMSChart.PublicFunction.ChartOrientation), CType(3, PCLinkMSChart.PublicFunction.ChartOrientation))
+                    folChart.setAxisTitle_Orientation(PCLinkMSChart.PublicFunction.ChartOrientation.chartVertic, PCLinkMSChart.PublicFunction.ChartOrientation.chartHorizontal0)
                     folChart.setShowP1Para = paraName  '要畫限範用的線才做
                     ' Time style 0 is passed as is to the time-of-day trend.
-                    folChart.TimeStyle = CType(0, PCLinkMSChart.MPTimeTrendEnum)
+                    folChart.TimeStyle = PCLinkMSChart.MPTimeTrendEnum.ByHour
                     folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
                     folChart.setPara1TargetRange(Ftarget, Ltarget, paraName & " " & MainForm.Default.rm.GetString("TargetRange"))
 
                     Select Case Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue)
                         Case 0 'BG
                             If My.Settings.GlucoseUnit = 1 Then
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mmol_L, unitName, True, True)
                             End If
                         Case 1 'KET
 
-                            folChart.ExeQuery(CType(1, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Ketone, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 2 'CHOL
                             If My.Settings.CHOLUnit = 1 Then
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mmol_L, unitName, True, True)
 
                             End If
                         Case 3 'UA
                             If My.Settings.UAUnit = 1 Then
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(2, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.umol_L, unitName, True, True)
                             End If
                         Case 4 'HGB
-                            folChart.ExeQuery(CType(4, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Lactate, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 5 'BP
                             '收縮壓/舒張壓 心跳
-                            folChart.ExeQuery(CType(5, LTParaEnum), CType(3, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hematocrit, MPUnitEnum.Percent, unitName, True, True)
                         Case 6 '血氧
                             '含氧 心跳
-                            folChart.ExeQuery(CType(6, LTParaEnum), CType(4, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hemoglobin, MPUnitEnum.g_dL, unitName, True, True)
                     End Select
 
                     folChart.showChart()
@@ -259,7 +259,7 @@ Partial Public Class BGPrintReport
                     folChart.setSlotName(New String() {MainForm.Default.rm.GetString("Gen"), MainForm.Default.rm.GetString("AC"), MainForm.Default.rm.GetString("PC")})
                     folChart.setHiLoName(New String() {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
                     folChart.setAxisTitle(BgDataCondition1.ChartGroupComboBox1.ComboBox1.Text.ToString, 0, 3, 0, 0, paraName & " (" & unitName & ")", 0, 0, 0, 0)
-                    folChart.setAxisTitle_Orientation(CType(1, PCLinkMSChart.PublicFunction.ChartOrientation), CType(3, PCLinkMSChart.PublicFunction.ChartOrientation))
+                    folChart.setAxisTitle_Orientation(PCLinkMSChart.PublicFunction.ChartOrientation.chartVertic, PCLinkMSChart.PublicFunction.ChartOrientation.chartHorizontal0)
                     folChart.setShowP1Para = paraName  '要畫限範用的線才做
                     folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
                     folChart.setPara1TargetRange(Ftarget, Ltarget, paraName & " " & MainForm.Default.rm.GetString("TargetRange"))
@@ -267,34 +267,34 @@ Partial Public Class BGPrintReport
                     Select Case Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue)
                         Case 0 'BG
                             If My.Settings.GlucoseUnit = 1 Then
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mmol_L, unitName, True, True)
                             End If
                         Case 1 'KET
 
-                            folChart.ExeQuery(CType(1, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Ketone, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 2 'CHOL
                             If My.Settings.CHOLUnit = 1 Then
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mmol_L, unitName, True, True)
 
                             End If
                         Case 3 'UA
                             If My.Settings.UAUnit = 1 Then
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(2, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.umol_L, unitName, True, True)
                             End If
                         Case 4 'HGB
-                            folChart.ExeQuery(CType(4, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Lactate, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 5 'BP
                             '收縮壓/舒張壓 心跳
-                            folChart.ExeQuery(CType(5, LTParaEnum), CType(3, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hematocrit, MPUnitEnum.Percent, unitName, True, True)
                         Case 6 '血氧
                             '含氧 心跳
-                            folChart.ExeQuery(CType(6, LTParaEnum), CType(4, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hemoglobin, MPUnitEnum.g_dL, unitName, True, True)
                     End Select
 
                     folChart.showChart()
