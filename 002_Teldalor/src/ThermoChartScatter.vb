@@ -47,7 +47,7 @@ Public Class ThermoChartScatter
         End If
         ' Time index 0 means no time-of-day filter. Otherwise the bounds are whole minutes,
         ' inclusive at both ends.
-        If Convert.ToInt16(ThermoDataCondition1.CB_TimeRange.SelectedIndex) <> 0 Then
+        If ThermoDataCondition1.CB_TimeRange.SelectedIndex <> 0 Then
             QueryString = QueryString _
             & " and MTime >= '" & STime.ToString("HH:mm") _
             & "' and MTime <= '" & ETime.ToString("HH:mm") & "'"
@@ -68,7 +68,7 @@ Public Class ThermoChartScatter
                 EDate = DateTime.Now
             End If
         End If
-        If Convert.ToInt16(ThermoDataCondition1.CB_TimeRange.SelectedIndex) = 0 Then
+        If ThermoDataCondition1.CB_TimeRange.SelectedIndex = 0 Then
             STime = Convert.ToDateTime("2017/10/14 00:00:00")
             ETime = Convert.ToDateTime("2017/10/14 23:59:59")
         End If
@@ -87,7 +87,7 @@ Public Class ThermoChartScatter
 
         ' Low and High stay 0 unless getTarget writes them. The same target band goes to all three
         ' chart styles.
-        getTarget(Low, High, Convert.ToInt16(GetDBData.MeasureType.IRT))
+        getTarget(Low, High, GetDBData.MeasureType.IRT)
         Select Case ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.SelectedIndex
             Case 0
                 ''Linear Trend

@@ -21,7 +21,7 @@ Public Class ThermoDataList
     ''' PValue1 is stored in tenths of a degree; ThermoValueTransfer rounds it per meter model.
     ''' </summary>
     Protected Overrides Function getValues(ByVal r As DataRow) As Object()
-        Return New Object() {ThermoValueTransfer(Convert.ToSingle(r.Item("PValue1")), getMeterRound(r.Item("MeterNo").ToString, iParasType)).ToString}
+        Return New Object() {ThermoValueTransfer(Convert.ToSingle(r.Item("PValue1")), getMeterRound(r.Item("MeterNo").ToString, iParasType))}
     End Function
 
     '雙擊該筆資料

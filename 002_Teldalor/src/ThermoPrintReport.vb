@@ -33,7 +33,7 @@ Public Class ThermoPrintReport
     ''' PValue1 is stored in tenths of a degree; ThermoValueTransfer rounds it per meter model.
     ''' </summary>
     Protected Overrides Function getValues(ByVal r As DataRow) As String()
-        Return New String() {ThermoValueTransfer(Convert.ToSingle(r("PValue1")), getMeterRound(r("MeterNo").ToString, iParasType)).ToString}
+        Return New String() {ThermoValueTransfer(Convert.ToSingle(r("PValue1")), getMeterRound(r("MeterNo").ToString, iParasType))}
     End Function
 
 End Class
