@@ -134,10 +134,9 @@ Public Class ThermoResultEditForm1
         Dim bResult As Boolean = False
         bResult = PublicFunction.UpdateMResult(AutoNo, TB_Note.Text)
         If bResult = True Then
-            ' 0 + 0 is MsgBoxStyle.OkOnly.
-            MsgBox("OK!", 0 + 0, MainForm.APP_Title)
+            MsgBox("OK!", MsgBoxStyle.OkOnly, MainForm.APP_Title)
         Else
-            MsgBox("Something Error!", 0 + 0, MainForm.APP_Title)
+            MsgBox("Something Error!", MsgBoxStyle.OkOnly, MainForm.APP_Title)
         End If
         Me.Close()
     End Sub
