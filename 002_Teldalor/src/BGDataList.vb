@@ -326,10 +326,10 @@ Public Class BGDataList
                     Try
                         ' False overwrites an existing file; Encoding.Unicode writes UTF-16
                         ' little-endian with a byte order mark.
-                        Using MyReadFile As New System.IO.StreamWriter(sExFName, False, Encoding.Unicode, 512) '宣告寫入檔案
+                        Using MyWriteFile As New System.IO.StreamWriter(sExFName, False, Encoding.Unicode, 512) '宣告寫入檔案
 
                             '寫入檔案
-                            MyReadFile.Write(iSBGDL)
+                            MyWriteFile.Write(iSBGDL)
                         End Using
                         l_ExportStatus.Visible = True
                         l_ExportStatus.Text = MainForm.rm.GetString("Export_OK")
