@@ -73,10 +73,10 @@ Public Class BGResultEditForm
         gp.AddArc(w - r, h - r, r, r, 0, 90) '右下角
         gp.AddArc(x, h - (r - 1), r, r, 90, 90) '左下角
         gp.CloseAllFigures()
-        Dim s As New Region(gp)
-        Me.Region = s
+        Dim formRegion As New Region(gp)
+        Me.Region = formRegion
         gp.Dispose()
-        s = Nothing
+        formRegion = Nothing
     End Sub
 
     ''' <summary>
