@@ -75,7 +75,7 @@ Partial Class ThermoChartScatter
         Me.Margin = New System.Windows.Forms.Padding(3, 4, 3, 4)
         Me.Name = "ThermoChartScatter"
         Me.Size = New System.Drawing.Size(718, 584)
-        AddHandler MyBase.Load, AddressOf Me.BGChart_Load
+        AddHandler MyBase.Load, AddressOf Me.ThermoChart_Load
         CType(Me.PB_OK, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 

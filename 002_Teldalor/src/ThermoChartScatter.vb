@@ -13,7 +13,7 @@ Public Class ThermoChartScatter
     ''' The combo boxes must be filled before ApplyChart, which reads their SelectedValue and
     ''' SelectedIndex.
     ''' </summary>
-    Private Sub BGChart_Load(sender As Object, e As EventArgs)
+    Private Sub ThermoChart_Load(sender As Object, e As EventArgs)
         ThermoDataCondition1.addComboBoxData()
         ApplyChart()
         setToolTip()
@@ -73,7 +73,7 @@ Public Class ThermoChartScatter
             ETime = Convert.ToDateTime("2017/10/14 23:59:59")
         End If
 
-        Dim bpOutput As stTOchart = R2CC.setSource2IRT(MResultData)
+        Dim thermoOutput As stTOchart = R2CC.setSource2IRT(MResultData)
 
         Dim T_Unit As String = getUserSetting_Unit_Name(GetDBData.MeasureType.IRT)
         ' Each query replaces the previous chart; without the clear, new charts would pile up in
@@ -91,52 +91,52 @@ Public Class ThermoChartScatter
         Select Case ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.SelectedIndex
             Case 0
                 ''Linear Trend
-                Dim BGAll As LinearTrend
-                BGAll = New LinearTrend(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
-                BGAll.Location = New Point(3, 3)
+                Dim ThermoAll As LinearTrend
+                ThermoAll = New LinearTrend(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
+                ThermoAll.Location = New Point(3, 3)
 
-                BGAll.Para1DataList = bpOutput.retList
-                BGAll.setSlotisAll(0)
-                BGAll.Para1MaxRecordCountByDate = bpOutput.i1DayMaxCount
-                BGAll.setSlotName(MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"))
-                BGAll.setHiLoName(MainForm.rm.GetString("Meter_display_low"), MainForm.rm.GetString("Meter_display_Hi"))
-                BGAll.setAxisTitle(ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.Text.ToString, 0, 0, 0, 0, T_Para & " (" & T_Unit & ")", 0, 0, 0, 0)
-                BGAll.setShowP1Para = T_Para
-                BGAll.setPara1TargetRange(Low, High, T_Para & " " & MainForm.rm.GetString("TargetRange"))
+                ThermoAll.Para1DataList = thermoOutput.retList
+                ThermoAll.setSlotisAll(0)
+                ThermoAll.Para1MaxRecordCountByDate = thermoOutput.i1DayMaxCount
+                ThermoAll.setSlotName(MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"))
+                ThermoAll.setHiLoName(MainForm.rm.GetString("Meter_display_low"), MainForm.rm.GetString("Meter_display_Hi"))
+                ThermoAll.setAxisTitle(ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.Text.ToString, 0, 0, 0, 0, T_Para & " (" & T_Unit & ")", 0, 0, 0, 0)
+                ThermoAll.setShowP1Para = T_Para
+                ThermoAll.setPara1TargetRange(Low, High, T_Para & " " & MainForm.rm.GetString("TargetRange"))
                 ' A setting of 128 selects Celsius; any other value charts in Fahrenheit.
                 If My.Settings.SThermoUnit = 128 Then
                     ' Only the linear trend takes the date span. The time-of-day and weekday
                     ' charts take none.
-                    BGAll.ExeQuery(LTParaEnum.Para_Thermo, SDate, EDate, MPUnitEnum.Celsius, T_Unit, True)
+                    ThermoAll.ExeQuery(LTParaEnum.Para_Thermo, SDate, EDate, MPUnitEnum.Celsius, T_Unit, True)
                 Else
-                    BGAll.ExeQuery(LTParaEnum.Para_Thermo, SDate, EDate, MPUnitEnum.Fahrenheit, T_Unit, True)
+                    ThermoAll.ExeQuery(LTParaEnum.Para_Thermo, SDate, EDate, MPUnitEnum.Fahrenheit, T_Unit, True)
                 End If
 
-                panel1.Controls.Add(BGAll)
-                BGAll.showChart()
+                panel1.Controls.Add(ThermoAll)
+                ThermoAll.showChart()
             Case 1
-                Dim BGByDate As LinearTrendByTime
-                BGByDate = New LinearTrendByTime(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
-                BGByDate.Location = New Point(3, 3)
+                Dim ThermoByTime As LinearTrendByTime
+                ThermoByTime = New LinearTrendByTime(MainForm.sDateFormat, MainForm.sTimeFormat, MainForm.MSChart_color)
+                ThermoByTime.Location = New Point(3, 3)
 
-                BGByDate.Para1DataList = bpOutput.retList
-                BGByDate.setSlotisAll(0)
-                BGByDate.setSlotName(MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"))
-                BGByDate.setHiLoName(MainForm.rm.GetString("Meter_display_low"), MainForm.rm.GetString("Meter_display_Hi"))
-                BGByDate.setAxisTitle(ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.Text.ToString, 0, 0, 0, 0, T_Para & " (" & T_Unit & ")", 0, 0, 0, 0)
-                BGByDate.setShowP1Para = T_Para
-                BGByDate.TimeStyle = MPTimeTrendEnum.Avg
-                BGByDate.setShowAverage = MainForm.rm.GetString("RAVG")
+                ThermoByTime.Para1DataList = thermoOutput.retList
+                ThermoByTime.setSlotisAll(0)
+                ThermoByTime.setSlotName(MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"))
+                ThermoByTime.setHiLoName(MainForm.rm.GetString("Meter_display_low"), MainForm.rm.GetString("Meter_display_Hi"))
+                ThermoByTime.setAxisTitle(ThermoDataCondition1.BpChartGroupComboBox1.ComboBox1.Text.ToString, 0, 0, 0, 0, T_Para & " (" & T_Unit & ")", 0, 0, 0, 0)
+                ThermoByTime.setShowP1Para = T_Para
+                ThermoByTime.TimeStyle = MPTimeTrendEnum.Avg
+                ThermoByTime.setShowAverage = MainForm.rm.GetString("RAVG")
 
-                BGByDate.setPara1TargetRange(Low, High, T_Para & " " & MainForm.rm.GetString("TargetRange"))
+                ThermoByTime.setPara1TargetRange(Low, High, T_Para & " " & MainForm.rm.GetString("TargetRange"))
                 If My.Settings.SThermoUnit = 128 Then
-                    BGByDate.ExeQuery(LTParaEnum.Para_Thermo, MPUnitEnum.Celsius, T_Unit, True, True)
+                    ThermoByTime.ExeQuery(LTParaEnum.Para_Thermo, MPUnitEnum.Celsius, T_Unit, True, True)
                 Else
-                    BGByDate.ExeQuery(LTParaEnum.Para_Thermo, MPUnitEnum.Fahrenheit, T_Unit, True, True)
+                    ThermoByTime.ExeQuery(LTParaEnum.Para_Thermo, MPUnitEnum.Fahrenheit, T_Unit, True, True)
                 End If
 
-                panel1.Controls.Add(BGByDate)
-                BGByDate.showChart()
+                panel1.Controls.Add(ThermoByTime)
+                ThermoByTime.showChart()
 
             Case 2
                 ' The order of this list sets the weekday order on the chart: WeekDay_2 through
@@ -156,7 +156,7 @@ Public Class ThermoChartScatter
                 ByWeekDay.setWeekList = pWeekDayStrList
                 ByWeekDay.Location = New Point(3, 3)
 
-                ByWeekDay.Para1DataList = bpOutput.retList
+                ByWeekDay.Para1DataList = thermoOutput.retList
                 ByWeekDay.setSlotisAll(0)
                 ByWeekDay.setSlotName(MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"), MainForm.rm.GetString("Thermo"))
                 ByWeekDay.setHiLoName(MainForm.rm.GetString("Meter_display_low"), MainForm.rm.GetString("Meter_display_Hi"))
