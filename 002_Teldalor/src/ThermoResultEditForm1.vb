@@ -21,7 +21,7 @@ Public Class ThermoResultEditForm1
         sNote = GridData.Cells("MR_Note").Value.ToString
     End Sub
 
-    Private Sub BGResultEditForm_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub ThermoResultEditForm1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Text = MainForm.APP_Title
         lb_hDateTime.Text = MainForm.Default.rm.GetString("Date") + "/" + MainForm.Default.rm.GetString("Time")
         lb_hVlue.Text = MainForm.Default.rm.GetString("DownLoad_DataGridView_Value") + "(" + PublicFunction.getUnitString(My.Settings.Default.SThermoUnit) + ")"
@@ -93,13 +93,13 @@ Public Class ThermoResultEditForm1
         PB_Cancel.Image = Global.Teldalor.My.Resources.Resources.Button_Cancel
     End Sub
 
-    Private Sub BGResultEditForm_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
+    Private Sub ThermoResultEditForm1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown
         ' Keeps the negated press point. The form has no border, so client and form origins match.
         ' Pressing at (50,20) with the cursor at screen (400,300) moves the form to (350,280).
         mouse_offset = New Point(-e.X, -e.Y)
     End Sub
 
-    Private Sub BGResultEditForm_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub ThermoResultEditForm1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         If e.Button = Windows.Forms.MouseButtons.Left Then
 
             Dim mousePos As Point
