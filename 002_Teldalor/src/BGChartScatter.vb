@@ -74,7 +74,7 @@ Public Class BGChartScatter
         End If
 
         ' 99 means all slots. The same raw value is also handed to setSlotisAll on each chart.
-        If (Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue()) <> 99) Then
+        If (Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue()) <> MeterSlotType.All) Then
             sCommand = sCommand & " and PMeterSlotType = " & Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue())
         End If
 

@@ -153,7 +153,7 @@ Public Class BGDataList
                 DateTime2String_Date(EDat) & "'"
 
         End If
-        If nMeterSlotFlag <> 99 Then
+        If nMeterSlotFlag <> MeterSlotType.All Then
             sSqlQueryString = sSqlQueryString & " and PMeterSlotType = " & Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue)
         End If
         ' Rows with slot type 3 are never listed, whatever the slot filter says; the check before

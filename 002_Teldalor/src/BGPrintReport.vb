@@ -58,7 +58,7 @@ Partial Public Class BGPrintReport
             End If
 
             ' Slot 99 means ALL; any other value restricts to that one slot.
-            If Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue) <> 99 Then
+            If Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue) <> PublicFunction.MeterSlotType.All Then
                 wherePhrase &= " and PMeterSlotType = " & Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue)
             End If
 
