@@ -143,7 +143,7 @@ Public Class BGDataList
         BGDataGridView1.Columns.Item("MR_Date").DefaultCellStyle.Format = MainForm.sDateFormat
         BGDataGridView1.Columns.Item("MR_Time").DefaultCellStyle.Format = MainForm.sTimeFormat
 
-        sSqlQueryString = " where UserNo = " & dr_Now_UserProfile.Item("UserNo").ToString & " and (PParasType = 3 or PParasType = " & 0 & ")"
+        sSqlQueryString = " where UserNo = " & dr_Now_UserProfile.Item("UserNo").ToString & " and (PParasType = 3 or PParasType = " & ParasType.BG & ")"
         If Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue) <> 99 Then
             sSqlQueryString &= " and PParasSubType = " & DB_MP_Convert2_DLL(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
         End If
@@ -153,7 +153,7 @@ Public Class BGDataList
                 DateTime2String_Date(EDat) & "'"
 
         End If
-        If nMeterSlotFlag <> 99 Then
+        If nMeterSlotFlag <> MeterSlotType.All Then
             sSqlQueryString = sSqlQueryString & " and PMeterSlotType = " & Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue)
         End If
         ' Rows with slot type 3 are never listed, whatever the slot filter says; the check before
@@ -326,10 +326,10 @@ Public Class BGDataList
                     Try
                         ' False overwrites an existing file; Encoding.Unicode writes UTF-16
                         ' little-endian with a byte order mark.
-                        Using MyReadFile As New System.IO.StreamWriter(sExFName, False, Encoding.Unicode, 512) '宣告寫入檔案
+                        Using MyWriteFile As New System.IO.StreamWriter(sExFName, False, Encoding.Unicode, 512) '宣告寫入檔案
 
                             '寫入檔案
-                            MyReadFile.Write(iSBGDL)
+                            MyWriteFile.Write(iSBGDL)
                         End Using
                         l_ExportStatus.Visible = True
                         l_ExportStatus.Text = MainForm.rm.GetString("Export_OK")

@@ -43,7 +43,7 @@ Partial Public Class BGPrintReport
             Dim qrySlot As Integer = Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue)
 
             ' Only parameter types 0 and 3 for the current user are read.
-            Dim wherePhrase As String = " where UserNo = " & PublicFunction.dr_Now_UserProfile("UserNo").ToString & " and (PParasType = 3 or PParasType = " & 0 & ")"
+            Dim wherePhrase As String = " where UserNo = " & PublicFunction.dr_Now_UserProfile("UserNo").ToString & " and (PParasType = 3 or PParasType = " & PublicFunction.ParasType.BG & ")"
 
             ' A value of 99 means ALL and adds no subtype filter.
             If Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue) <> 99 Then '等於99代表選ALL
@@ -58,7 +58,7 @@ Partial Public Class BGPrintReport
             End If
 
             ' Slot 99 means ALL; any other value restricts to that one slot.
-            If Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue) <> 99 Then
+            If Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue) <> PublicFunction.MeterSlotType.All Then
                 wherePhrase &= " and PMeterSlotType = " & Convert.ToInt32(BgDataCondition1.SlotComboBox1.ComboBox1.SelectedValue)
             End If
 
@@ -104,7 +104,7 @@ Partial Public Class BGPrintReport
             Dim stChartData As stTOchart = oConvert.setSource2MP(findData)
 
             Dim unitName As String = PublicFunction.getUserSetting_Unit_Name(Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
-            Dim paraName As String = PublicFunction.getParasTypeName2(0, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
+            Dim paraName As String = PublicFunction.getParasTypeName2(PublicFunction.ParasType.BG, Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue))
             Dim Ftarget As Single = 0
             Dim Ltarget As Single = 0
             ' Ftarget and Ltarget are filled ByRef for the current test type and drawn as the
@@ -128,7 +128,7 @@ Partial Public Class BGPrintReport
                     folChart.setSlotName(New String() {MainForm.Default.rm.GetString("Gen"), MainForm.Default.rm.GetString("AC"), MainForm.Default.rm.GetString("PC")})
                     folChart.setHiLoName(New String() {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
                     folChart.setAxisTitle(BgDataCondition1.ChartGroupComboBox1.ComboBox1.Text.ToString, 0, 3, 0, 0, paraName & " (" & unitName & ")", 0, 0, 0, 0)
-                    folChart.setAxisTitle_Orientation(CType(1, PCLinkMSChart.PublicFunction.ChartOrientation), CType(3, PCLinkMSChart.PublicFunction.ChartOrientation))
+                    folChart.setAxisTitle_Orientation(PCLinkMSChart.PublicFunction.ChartOrientation.chartVertic, PCLinkMSChart.PublicFunction.ChartOrientation.chartHorizontal0)
                     folChart.setShowP1Para = paraName  '要畫限範用的線才做
                     folChart.setPara1TargetRange(Ftarget, Ltarget, paraName & " " & MainForm.Default.rm.GetString("TargetRange"))
 
@@ -143,35 +143,35 @@ Partial Public Class BGPrintReport
                                 ' Only this date-based chart takes the From/To span; the
                                 ' time-of-day and weekday charts below ignore chartFromDate and
                                 ' chartEndDate.
-                                folChart.ExeQuery(CType(0, LTParaEnum), chartFromDate, chartEndDate, CType(0, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, chartFromDate, chartEndDate, MPUnitEnum.mg_dL, unitName, True)
                             Else
-                                folChart.ExeQuery(CType(0, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
                             End If
 
                         Case 1 'KET
-                            folChart.ExeQuery(CType(1, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Ketone, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
                         Case 2 'CHOL
                             If My.Settings.CHOLUnit = 1 Then
-                                folChart.ExeQuery(CType(2, LTParaEnum), chartFromDate, chartEndDate, CType(0, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, chartFromDate, chartEndDate, MPUnitEnum.mg_dL, unitName, True)
                             Else
-                                folChart.ExeQuery(CType(2, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
 
                             End If
 
                         Case 3 'UA
                             If My.Settings.UAUnit = 1 Then
-                                folChart.ExeQuery(CType(3, LTParaEnum), chartFromDate, chartEndDate, CType(0, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, chartFromDate, chartEndDate, MPUnitEnum.mg_dL, unitName, True)
                             Else
-                                folChart.ExeQuery(CType(3, LTParaEnum), chartFromDate, chartEndDate, CType(2, MPUnitEnum), unitName, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, chartFromDate, chartEndDate, MPUnitEnum.umol_L, unitName, True)
                             End If
                         Case 4 'HGB
-                            folChart.ExeQuery(CType(4, LTParaEnum), chartFromDate, chartEndDate, CType(1, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Lactate, chartFromDate, chartEndDate, MPUnitEnum.mmol_L, unitName, True)
                         Case 5 'BP
                             '收縮壓/舒張壓 心跳
-                            folChart.ExeQuery(CType(5, LTParaEnum), chartFromDate, chartEndDate, CType(3, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Hematocrit, chartFromDate, chartEndDate, MPUnitEnum.Percent, unitName, True)
                         Case 6 '血氧
                             '含氧 心跳
-                            folChart.ExeQuery(CType(6, LTParaEnum), chartFromDate, chartEndDate, CType(4, MPUnitEnum), unitName, True)
+                            folChart.ExeQuery(LTParaEnum.Hemoglobin, chartFromDate, chartEndDate, MPUnitEnum.g_dL, unitName, True)
 
                     End Select
 
@@ -192,44 +192,44 @@ Partial Public Class BGPrintReport
                     folChart.setSlotName(New String() {MainForm.Default.rm.GetString("Gen"), MainForm.Default.rm.GetString("AC"), MainForm.Default.rm.GetString("PC")})
                     folChart.setHiLoName(New String() {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
                     folChart.setAxisTitle(BgDataCondition1.ChartGroupComboBox1.ComboBox1.Text.ToString, 0, 3, 0, 0, paraName & " (" & unitName & ")", 0, 0, 0, 0)
-                    folChart.setAxisTitle_Orientation(CType(1, PCLinkMSChart.PublicFunction.ChartOrientation), CType(3, PCLinkMSChart.PublicFunction.ChartOrientation))
+                    folChart.setAxisTitle_Orientation(PCLinkMSChart.PublicFunction.ChartOrientation.chartVertic, PCLinkMSChart.PublicFunction.ChartOrientation.chartHorizontal0)
                     folChart.setShowP1Para = paraName  '要畫限範用的線才做
                     ' Time style 0 is passed as is to the time-of-day trend.
-                    folChart.TimeStyle = CType(0, PCLinkMSChart.MPTimeTrendEnum)
+                    folChart.TimeStyle = PCLinkMSChart.MPTimeTrendEnum.ByHour
                     folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
                     folChart.setPara1TargetRange(Ftarget, Ltarget, paraName & " " & MainForm.Default.rm.GetString("TargetRange"))
 
                     Select Case Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue)
                         Case 0 'BG
                             If My.Settings.GlucoseUnit = 1 Then
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mmol_L, unitName, True, True)
                             End If
                         Case 1 'KET
 
-                            folChart.ExeQuery(CType(1, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Ketone, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 2 'CHOL
                             If My.Settings.CHOLUnit = 1 Then
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mmol_L, unitName, True, True)
 
                             End If
                         Case 3 'UA
                             If My.Settings.UAUnit = 1 Then
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(2, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.umol_L, unitName, True, True)
                             End If
                         Case 4 'HGB
-                            folChart.ExeQuery(CType(4, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Lactate, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 5 'BP
                             '收縮壓/舒張壓 心跳
-                            folChart.ExeQuery(CType(5, LTParaEnum), CType(3, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hematocrit, MPUnitEnum.Percent, unitName, True, True)
                         Case 6 '血氧
                             '含氧 心跳
-                            folChart.ExeQuery(CType(6, LTParaEnum), CType(4, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hemoglobin, MPUnitEnum.g_dL, unitName, True, True)
                     End Select
 
                     folChart.showChart()
@@ -259,7 +259,7 @@ Partial Public Class BGPrintReport
                     folChart.setSlotName(New String() {MainForm.Default.rm.GetString("Gen"), MainForm.Default.rm.GetString("AC"), MainForm.Default.rm.GetString("PC")})
                     folChart.setHiLoName(New String() {MainForm.Default.rm.GetString("Meter_display_low"), MainForm.Default.rm.GetString("Meter_display_Hi")})
                     folChart.setAxisTitle(BgDataCondition1.ChartGroupComboBox1.ComboBox1.Text.ToString, 0, 3, 0, 0, paraName & " (" & unitName & ")", 0, 0, 0, 0)
-                    folChart.setAxisTitle_Orientation(CType(1, PCLinkMSChart.PublicFunction.ChartOrientation), CType(3, PCLinkMSChart.PublicFunction.ChartOrientation))
+                    folChart.setAxisTitle_Orientation(PCLinkMSChart.PublicFunction.ChartOrientation.chartVertic, PCLinkMSChart.PublicFunction.ChartOrientation.chartHorizontal0)
                     folChart.setShowP1Para = paraName  '要畫限範用的線才做
                     folChart.setShowAverage = MainForm.Default.rm.GetString("RAVG")
                     folChart.setPara1TargetRange(Ftarget, Ltarget, paraName & " " & MainForm.Default.rm.GetString("TargetRange"))
@@ -267,34 +267,34 @@ Partial Public Class BGPrintReport
                     Select Case Convert.ToInt16(BgDataCondition1.cb_MP_Type.SelectedValue)
                         Case 0 'BG
                             If My.Settings.GlucoseUnit = 1 Then
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(0, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Glucose, MPUnitEnum.mmol_L, unitName, True, True)
                             End If
                         Case 1 'KET
 
-                            folChart.ExeQuery(CType(1, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Ketone, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 2 'CHOL
                             If My.Settings.CHOLUnit = 1 Then
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(2, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.Cholesterol, MPUnitEnum.mmol_L, unitName, True, True)
 
                             End If
                         Case 3 'UA
                             If My.Settings.UAUnit = 1 Then
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(0, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.mg_dL, unitName, True, True)
                             Else
-                                folChart.ExeQuery(CType(3, LTParaEnum), CType(2, MPUnitEnum), unitName, True, True)
+                                folChart.ExeQuery(LTParaEnum.UricAcid, MPUnitEnum.umol_L, unitName, True, True)
                             End If
                         Case 4 'HGB
-                            folChart.ExeQuery(CType(4, LTParaEnum), CType(1, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Lactate, MPUnitEnum.mmol_L, unitName, True, True)
                         Case 5 'BP
                             '收縮壓/舒張壓 心跳
-                            folChart.ExeQuery(CType(5, LTParaEnum), CType(3, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hematocrit, MPUnitEnum.Percent, unitName, True, True)
                         Case 6 '血氧
                             '含氧 心跳
-                            folChart.ExeQuery(CType(6, LTParaEnum), CType(4, MPUnitEnum), unitName, True, True)
+                            folChart.ExeQuery(LTParaEnum.Hemoglobin, MPUnitEnum.g_dL, unitName, True, True)
                     End Select
 
                     folChart.showChart()

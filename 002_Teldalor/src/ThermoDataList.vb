@@ -7,21 +7,21 @@ Public Class ThermoDataList
 
     Public Sub New()
         MyBase.New()
-        iParasType = 2
+        iParasType = ParasType.IRT
     End Sub
 
     ''' <summary>
     ''' One value column, MR_Value1, which ThermoResultEditForm1 reads.
     ''' </summary>
     Protected Overrides Sub addValueColumns()
-        DataGridView1.Columns.Add("MR_Value1", MainForm.Default.rm.GetString("DownLoad_DataGridView_Value") & " (" & getUserSetting_Unit_Name(8) & ")")
+        DataGridView1.Columns.Add("MR_Value1", MainForm.Default.rm.GetString("DownLoad_DataGridView_Value") & " (" & getUserSetting_Unit_Name(GetDBData.MeasureType.IRT) & ")")
     End Sub
 
     ''' <summary>
     ''' PValue1 is stored in tenths of a degree; ThermoValueTransfer rounds it per meter model.
     ''' </summary>
     Protected Overrides Function getValues(ByVal r As DataRow) As Object()
-        Return New Object() {ThermoValueTransfer(Convert.ToSingle(r.Item("PValue1")), getMeterRound(r.Item("MeterNo").ToString, iParasType)).ToString}
+        Return New Object() {ThermoValueTransfer(Convert.ToSingle(r.Item("PValue1")), getMeterRound(r.Item("MeterNo").ToString, iParasType))}
     End Function
 
     '雙擊該筆資料
