@@ -1,6 +1,3 @@
-Imports PCLinkLibrary
-Imports BLE_PCLink_Library.MeterInfo
-Imports BLE_PCLink_Library.BLE_PCLink
 ''' <summary>
 ''' Hosts the meter wizard. iStep tracks the current step, and the Next and Back buttons of the
 ''' child pages move it by one.
