@@ -4,7 +4,6 @@ Imports TeldaLor.PcLink
 Imports TeldaLor.PcLink.Connection
 Imports TeldaLor.PcLink.Meter
 Imports TeldaLor.PcLink.Meter.Record
-Imports TeldaLor.PcLink.Setting
 Imports System.Text.RegularExpressions
 Imports System.IO.Ports
 
