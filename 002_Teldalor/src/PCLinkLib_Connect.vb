@@ -61,9 +61,7 @@ Partial Public Class PCLinkLib_Connect
     Friend Function Connect2Meter(ByVal sMAC As String, ByVal Meter_ID As String, ByVal IsCable As Boolean) As Boolean
         iComPort = 0
         bIsCable = IsCable
-        Dim bConRes As Boolean = ConnectMeter(sMAC, Meter_ID)
-
-        Return bConRes
+        Return ConnectMeter(sMAC, Meter_ID)
     End Function
 
     Private Function ConnectMeter(ByVal sMAC As String, ByVal Meter_ID As String) As Boolean
