@@ -834,7 +834,7 @@ Partial Public Class PCLinkLib_Connect
         Try
 
 
-            Dim infomation As Object
+            Dim infomation As BLE_PcLink.Meter.Record.MeterInfo
             If bIsCable Then
                 infomation = myMeter.GetMeterInfo()
             Else
@@ -845,12 +845,12 @@ Partial Public Class PCLinkLib_Connect
             Dim dataCountB As Integer = 0
             Dim dataCount As Integer = 0
             If bIsCable Then
-                If CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).ProjectNo = "3261" AndAlso CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).SubModel.ToUpper = "E" Then
+                If infomation.ProjectNo = "3261" AndAlso infomation.SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
             Else
-                If CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).ProjectNo = "3261" AndAlso CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).SubModel.ToUpper = "E" Then
+                If infomation.ProjectNo = "3261" AndAlso infomation.SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
