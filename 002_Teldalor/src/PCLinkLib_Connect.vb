@@ -709,11 +709,11 @@ Partial Public Class PCLinkLib_Connect
                 ' The byte is cast to the enum by numeric value, with no check that it names a
                 ' defined user.
                 Dim userNumb As BLE_PcLink.Meter.Record.MeterUserNo = CType(UserNo, BLE_PcLink.Meter.Record.MeterUserNo)
-                Dim infomer As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
+                Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
                 ' A "3261" meter with submodel "E" has both users cleared, whatever UserNo says.
                 ' The full ProjectNo is compared here, not the four-character slice used while
                 ' connecting.
-                If infomer.ProjectNo = "3261" AndAlso infomer.SubModel.ToUpper = "E" Then
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper = "E" Then
                     myMeter.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User1)
                     myMeter.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
@@ -721,8 +721,8 @@ Partial Public Class PCLinkLib_Connect
                 End If
             Else
                 Dim userNumb As BLE_PcLink.Meter.Record.MeterUserNo = CType(UserNo, BLE_PcLink.Meter.Record.MeterUserNo)
-                Dim infomer As BLE_PcLink.Meter.Record.MeterInfo = myMeter_BLE.GetMeterInfo()
-                If infomer.ProjectNo = "3261" AndAlso infomer.SubModel.ToUpper() = "E" Then
+                Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo = myMeter_BLE.GetMeterInfo()
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper() = "E" Then
                     myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User1)
                     myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
@@ -834,23 +834,23 @@ Partial Public Class PCLinkLib_Connect
         Try
 
 
-            Dim infomation As BLE_PcLink.Meter.Record.MeterInfo
+            Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo
             If bIsCable Then
-                infomation = myMeter.GetMeterInfo()
+                MeterInfo = myMeter.GetMeterInfo()
             Else
-                infomation = myMeter_BLE.GetMeterInfo()
+                MeterInfo = myMeter_BLE.GetMeterInfo()
             End If
 
             Dim dataCountA As Integer = 0
             Dim dataCountB As Integer = 0
             Dim dataCount As Integer = 0
             If bIsCable Then
-                If infomation.ProjectNo = "3261" AndAlso infomation.SubModel.ToUpper = "E" Then
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
             Else
-                If infomation.ProjectNo = "3261" AndAlso infomation.SubModel.ToUpper = "E" Then
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
