@@ -894,7 +894,7 @@ Partial Public Class PCLinkLib_Connect
                 ' other UI events, such as clicks, run in the middle of the download.
                 Application.DoEvents()
 
-                Dim cou As Integer = 0
+                Dim iReadCount As Integer = 0
                 ' i, 1 then 2, is passed directly as the user argument of GetRecord.
                 For i = 1 To 2
                     If i = 2 Then
@@ -906,7 +906,7 @@ Partial Public Class PCLinkLib_Connect
                     source_start = 0
                     While source_start < dataCountA
                         Application.DoEvents()
-                        cou += 1
+                        iReadCount += 1
                         Dim NewR As DataRow = RecvDT.NewRow()
                         NewR("UserNo") = 0
                         NewR("SMPType") = 0
