@@ -920,19 +920,19 @@ Partial Public Class PCLinkLib_Connect
                         ' below only fills rows still at 3.
                         NewR("SMeasuredStatus") = 3
 
-                        Dim recordList As Object
+                        Dim record As Object
                         If bIsCable Then
-                            recordList = myMeter.GetRecord(source_start, i)
+                            record = myMeter.GetRecord(source_start, i)
                         Else
-                            recordList = myMeter_BLE.GetRecord(source_start, i)
+                            record = myMeter_BLE.GetRecord(source_start, i)
                         End If
-                        If Not recordList Is Nothing Then
+                        If Not record Is Nothing Then
 
                             ' BloodGlucose2in1 must be tested before BloodGlucose, because
                             ' Contains("BloodGlucose") is also true for the 2in1 type name and
                             ' would send it down the wrong branch.
-                            If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                            If record.GetType().ToString().Contains("BloodGlucose2in1") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -943,8 +943,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -955,8 +955,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodPressure") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -966,8 +966,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = ddd.Diastolic.ToString
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
+                            ElseIf record.GetType().ToString().Contains("Temperature") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1072,13 +1072,13 @@ Partial Public Class PCLinkLib_Connect
 
 
                     If bIsCable Then
-                        Dim recordList As BLE_PcLink.Meter.Record.AbstractRecord
-                        recordList = myMeter.GetRecord(source_start, userNo)
+                        Dim record As BLE_PcLink.Meter.Record.AbstractRecord
+                        record = myMeter.GetRecord(source_start, userNo)
                         Application.DoEvents()
-                        If Not recordList Is Nothing Then
+                        If Not record Is Nothing Then
 
-                            If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                            If record.GetType().ToString().Contains("BloodGlucose2in1") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1089,8 +1089,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1101,8 +1101,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodPressure") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1112,8 +1112,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = ddd.Diastolic.ToString
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
+                            ElseIf record.GetType().ToString().Contains("Temperature") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1164,12 +1164,12 @@ Partial Public Class PCLinkLib_Connect
                         End If
                     Else
 
-                        Dim recordList As BLE_PcLink.Meter.Record.AbstractRecord
-                        recordList = myMeter_BLE.GetRecord(source_start, userNo)
-                        If Not recordList Is Nothing Then
+                        Dim record As BLE_PcLink.Meter.Record.AbstractRecord
+                        record = myMeter_BLE.GetRecord(source_start, userNo)
+                        If Not record Is Nothing Then
 
-                            If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                            If record.GetType().ToString().Contains("BloodGlucose2in1") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1180,8 +1180,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1192,8 +1192,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodPressure") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1203,8 +1203,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = ddd.Diastolic.ToString
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
+                            ElseIf record.GetType().ToString().Contains("Temperature") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
