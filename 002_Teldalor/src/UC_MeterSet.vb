@@ -79,7 +79,7 @@ Public Class UC_MeterSet
     ''' </summary>
     Private Sub Step_function(ByVal [Step] As Integer)
         iStep = [Step]
-        Dim c As Boolean
+        Dim bResult As Boolean
         Select Case [Step]
             Case 1
                 TabPage2.Controls.Clear()
@@ -97,8 +97,8 @@ Public Class UC_MeterSet
                     Exit Sub
                 End If
                 bMultiUser = Minfo.bMultiUser
-                c = TestConnectMeter(Minfo.bisCable)
-                If c Then
+                bResult = TestConnectMeter(Minfo.bisCable)
+                If bResult Then
                     ' The profile is saved only after a successful test.
                     PublicFunction.update_Now_UserProfile_MeterConnectInfo(Minfo)
                     MessageBox.Show(MainForm.rm.GetString("Msg_ComOK"), MainForm.APP_Title)
@@ -127,27 +127,27 @@ Public Class UC_MeterSet
     ''' </summary>
     Private Function TestConnectMeter(ByVal bIsCable As Boolean) As Boolean
         Me.Cursor = Cursors.WaitCursor
-        Dim c As Boolean = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable)
+        Dim bResult As Boolean = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable)
         MainForm.PCL_Connect.DisConnect2Meter()
         Me.Cursor = Cursors.Default
-        Return c
+        Return bResult
     End Function
 
     Private Function MeterClear(ByVal bIsCable As Boolean) As Boolean
-        Dim c As Boolean = False
+        Dim bResult As Boolean = False
         Me.Cursor = Cursors.WaitCursor
-        c = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.ClearRecord(bMultiUser)
+        bResult = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.ClearRecord(bMultiUser)
         Me.Cursor = Cursors.Default
-        Return c
+        Return bResult
     End Function
 
     Private Function setMeterTime(ByVal dateTime As DateTime, ByVal bIsCable As Boolean, ByVal sMeterID As String) As Boolean
-        Dim c As Boolean = False
+        Dim bResult As Boolean = False
         Me.Cursor = Cursors.WaitCursor
         ' setTime runs only if the connect succeeded, and the result is False if either call
         ' fails.
-        c = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.setTime(dateTime)
+        bResult = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.setTime(dateTime)
         Me.Cursor = Cursors.Default
-        Return c
+        Return bResult
     End Function
 End Class
