@@ -13,7 +13,7 @@ Public Class UC_MeterSet
     Private Minfo As UC_Step12.SelectMeterConnectInfo
     Private iStep As Integer = 1
     Private sMeterID As String = ""
-    Private sMaterMAC As String = ""
+    Private sMeterMAC As String = ""
 
     Public Sub New(ByVal userID As String)
 
@@ -87,7 +87,7 @@ Public Class UC_MeterSet
             Case 2
                 Minfo = Tab2_uc_Step12.getConnectInfo()
                 sMeterID = Minfo.sMeterID
-                sMaterMAC = Minfo.BLE_MAC
+                sMeterMAC = Minfo.BLE_MAC
                 ' A port of -1 means no port was chosen, so the wizard returns to step 1 without
                 ' trying to connect.
                 If Minfo.iCOM_Port = -1 Then
@@ -127,7 +127,7 @@ Public Class UC_MeterSet
     ''' </summary>
     Private Function TestConnectMeter(ByVal bIsCable As Boolean) As Boolean
         Me.Cursor = Cursors.WaitCursor
-        Dim bResult As Boolean = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable)
+        Dim bResult As Boolean = MainForm.PCL_Connect.Connect2Meter(sMeterMAC, sMeterID, bIsCable)
         MainForm.PCL_Connect.DisConnect2Meter()
         Me.Cursor = Cursors.Default
         Return bResult
@@ -136,7 +136,7 @@ Public Class UC_MeterSet
     Private Function MeterClear(ByVal bIsCable As Boolean) As Boolean
         Dim bResult As Boolean = False
         Me.Cursor = Cursors.WaitCursor
-        bResult = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.ClearRecord(bMultiUser)
+        bResult = MainForm.PCL_Connect.Connect2Meter(sMeterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.ClearRecord(bMultiUser)
         Me.Cursor = Cursors.Default
         Return bResult
     End Function
@@ -146,7 +146,7 @@ Public Class UC_MeterSet
         Me.Cursor = Cursors.WaitCursor
         ' setTime runs only if the connect succeeded, and the result is False if either call
         ' fails.
-        bResult = MainForm.PCL_Connect.Connect2Meter(sMaterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.setTime(dateTime)
+        bResult = MainForm.PCL_Connect.Connect2Meter(sMeterMAC, sMeterID, bIsCable) AndAlso MainForm.PCL_Connect.setTime(dateTime)
         Me.Cursor = Cursors.Default
         Return bResult
     End Function
