@@ -32,8 +32,8 @@ Public Class UC_ClearMeterRecord
     ''' Shows a status in place of the step, red when OK is False. Title and buttons stay hidden
     ''' until reLoadUI, so no Back/Next events can occur meanwhile.
     ''' </summary>
-    Friend Sub setMessage(ByVal p As String, ByVal OK As Boolean)
-        lb_MSG.Text = p
+    Friend Sub setMessage(ByVal sMessage As String, ByVal OK As Boolean)
+        lb_MSG.Text = sMessage
         If (OK) Then
             lb_MSG.ForeColor = System.Drawing.Color.FromArgb(66, 66, 66)
         Else

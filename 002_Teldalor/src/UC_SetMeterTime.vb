@@ -57,8 +57,8 @@ Public Class UC_SetMeterTime
     ''' Shows the final result and hides the inputs and buttons, so the step cannot be run again
     ''' until reLoadUI is called.
     ''' </summary>
-    Friend Sub setMSG(ByVal p As String, ByVal OK As Boolean)
-        tb_MSG.Text = p
+    Friend Sub setMSG(ByVal sMessage As String, ByVal OK As Boolean)
+        tb_MSG.Text = sMessage
         If OK Then
             tb_MSG.ForeColor = Color.FromArgb(66, 66, 66)
         Else
