@@ -35,15 +35,15 @@ Public Class UC_SetMeterTime
     ''' Takes the date from DTP_Date and the time of day from DTP_Time.
     ''' </summary>
     Friend Function getTime() As DateTime
-        Dim c As DateTime
+        Dim dtTime As DateTime
         If RB_SysTime.Checked Then
-            c = DateTime.Now
+            dtTime = DateTime.Now
         Else
             ' The parts are taken as Gregorian date and time, whatever the culture's calendar and
             ' date pattern. Milliseconds are dropped.
-            c = New DateTime(DTP_Date.Value.Year, DTP_Date.Value.Month, DTP_Date.Value.Day, DTP_Time.Value.Hour, DTP_Time.Value.Minute, DTP_Time.Value.Second)
+            dtTime = New DateTime(DTP_Date.Value.Year, DTP_Date.Value.Month, DTP_Date.Value.Day, DTP_Time.Value.Hour, DTP_Time.Value.Minute, DTP_Time.Value.Second)
         End If
-        Return c
+        Return dtTime
     End Function
 
     Private Sub RB_SetTime_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles RB_SysTime.CheckedChanged, RB_SetTime.CheckedChanged
