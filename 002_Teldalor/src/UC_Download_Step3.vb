@@ -43,17 +43,17 @@ Public Class UC_Download_Step3
 
     '-- Check how many data that the user want to download------------------------
     Friend Function DownloadCount() As Integer
-        Dim num As Integer = 0
+        Dim iCount As Integer = 0
         If Me.CBox1.Text = MainForm.rm.GetString("RAll") Then
             ' "All" is sent as a request for 2000 readings.
-            num = 2000
+            iCount = 2000
         ElseIf Me.CBox1.Text.Trim <> "" Then
             ' The designer limits typed text to 3 characters, so the value fits in Int16. Text
             ' that is not a number leaves 0, like empty text, which the caller treats as no
             ' selection.
-            Int32.TryParse(Me.CBox1.Text, num)
+            Int32.TryParse(Me.CBox1.Text, iCount)
         End If
-        Return num
+        Return iCount
     End Function
 
     '--- Show and save the data got from meter ---------------------------------------------------------
