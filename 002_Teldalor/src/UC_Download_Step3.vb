@@ -98,12 +98,12 @@ Public Class UC_Download_Step3
             DGView1.ColumnHeadersDefaultCellStyle.BackColor = System.Drawing.Color.FromArgb(0, 60, 166)
             DGView1.ColumnHeadersDefaultCellStyle.ForeColor = Color.White
 
-            Dim num As Integer = 0
+            Dim iRowNo As Integer = 0
             For Each dr As DataRow In DT.Rows
-                Dim tmpDate As Date = Date.Now
+                Dim dtNow As Date = Date.Now
                 ' Save timestamp in yyyy/MM/dd HH:mm:ss form, zero-padded, so 9:05:03 becomes
                 ' 09:05:03. It is taken anew for each row.
-                Dim sTDate As String = tmpDate.Year & "/" & tmpDate.Month.ToString("00") & "/" & tmpDate.Day.ToString("00") & " " & tmpDate.Hour.ToString("00") & ":" & tmpDate.Minute.ToString("00") & ":" & tmpDate.Second.ToString("00")
+                Dim sTDate As String = dtNow.Year & "/" & dtNow.Month.ToString("00") & "/" & dtNow.Day.ToString("00") & " " & dtNow.Hour.ToString("00") & ":" & dtNow.Minute.ToString("00") & ":" & dtNow.Second.ToString("00")
 
                 Dim Rno As String
                 Dim sDDate As String = PublicFunction.DateFormat(dr("MDate").ToString(), MainForm.sDateFormat)
@@ -184,8 +184,8 @@ Public Class UC_Download_Step3
                 ' above; they are only left out of the grid. The row number still advances for a
                 ' blank value, so the numbering can skip.
                 If Convert.ToInt32(dr("PMeterSlotType").ToString()) <> 3 Then
-                    num += 1
-                    Rno = num.ToString()
+                    iRowNo += 1
+                    Rno = iRowNo.ToString()
                     If sMeasuredValue <> "" Then
                         DGView1.Rows.Add(Rno, sDDate, sTTime, sMeasuredValue, MP_meaTime, StateStr)
                         DGView1.Rows(DGView1.Rows.Count - 1).Resizable = DataGridViewTriState.False
