@@ -109,7 +109,7 @@ Public Class UC_Download_Step3
                 Dim sDDate As String = PublicFunction.DateFormat(dr("MDate").ToString(), MainForm.sDateFormat)
                 Dim sTTime As String = PublicFunction.TimeFormat(dr("MTime").ToString(), MainForm.sTimeFormat)
                 Dim sMeasuredValue As String = ""
-                Dim MP_meaTime As String = ""
+                Dim sSecondValue As String = ""
                 Dim StateStr As String = ""
                 ' Values are converted through strings, so a non-numeric type throws. Types other
                 ' than 0 to 3 leave the value empty, so the row is saved but not listed.
@@ -129,19 +129,19 @@ Public Class UC_Download_Step3
                                 sMeasuredValue = ""
                         End Select
 
-                        MP_meaTime = ""
+                        sSecondValue = ""
 
                         ' The same status rule applies to the second value, which only fills the
                         ' hidden column.
                         Select Case Convert.ToInt16(dr("SMeasuredStatus").ToString()) '後測類型
                             Case 1
-                                MP_meaTime += MainForm.rm.GetString("Meter_display_low")
+                                sSecondValue += MainForm.rm.GetString("Meter_display_low")
                             Case 2
-                                MP_meaTime += MainForm.rm.GetString("Meter_display_Hi")
+                                sSecondValue += MainForm.rm.GetString("Meter_display_Hi")
                             Case 0
-                                MP_meaTime += PublicFunction.MP_Value(sMeterNo, dr("SMPType").ToString(), dr("SValue1"), Convert.ToInt16(dr("PParasType").ToString()))
+                                sSecondValue += PublicFunction.MP_Value(sMeterNo, dr("SMPType").ToString(), dr("SValue1"), Convert.ToInt16(dr("PParasType").ToString()))
                             Case Else
-                                MP_meaTime = ""
+                                sSecondValue = ""
                         End Select
 
                         '儲存時依據所選(前中後測)時段儲存於 目前SQL定義為P:PM:S所對應之編號
@@ -187,7 +187,7 @@ Public Class UC_Download_Step3
                     iRowNo += 1
                     Rno = iRowNo.ToString()
                     If sMeasuredValue <> "" Then
-                        DGView1.Rows.Add(Rno, sDDate, sTTime, sMeasuredValue, MP_meaTime, StateStr)
+                        DGView1.Rows.Add(Rno, sDDate, sTTime, sMeasuredValue, sSecondValue, StateStr)
                         DGView1.Rows(DGView1.Rows.Count - 1).Resizable = DataGridViewTriState.False
                     End If
                 End If
