@@ -114,7 +114,7 @@ Public Class UC_Download_Step3
                 ' Values are converted through strings, so a non-numeric type throws. Types other
                 ' than 0 to 3 leave the value empty, so the row is saved but not listed.
                 Select Case Convert.ToInt16(dr("PParasType").ToString()) '類別:血壓/血糖/體溫
-                    Case 0 '--- Glucose ------------------------------
+                    Case ParasType.BG '--- Glucose ------------------------------
                         sMeasuredValue = PublicFunction.getParasTypeName(Convert.ToInt16(dr("PParasType")), Convert.ToInt16(dr("PParasSubType"))) & ":"
                         ' Status 1 and 2 show the meter's Lo and Hi text instead of a number. Any
                         ' other unknown status blanks the whole value, which hides the row.
@@ -147,15 +147,15 @@ Public Class UC_Download_Step3
                         '儲存時依據所選(前中後測)時段儲存於 目前SQL定義為P:PM:S所對應之編號
                         dr("PAPSlot") = PublicFunction.findTimeSlot(dr("MTime").ToString()).ToString()
 
-                    Case 1 '--- Blood Pressure -----------------------
+                    Case ParasType.BP '--- Blood Pressure -----------------------
                         ' Systolic and diastolic are rounded per meter model. Pulse is shown as
                         ' received.
                         sMeasuredValue = MainForm.rm.GetString("DataGridView_Sys") & "：" & PublicFunction.BPValueTransfer(Convert.ToSingle(dr("PValue1")), PublicFunction.getMeterRound(sMeterNo, Convert.ToInt16(dr("PParasType").ToString()))) & " " &
                                          MainForm.rm.GetString("DataGridView_Dia") & "：" & PublicFunction.BPValueTransfer(Convert.ToSingle(dr("PValue2")), PublicFunction.getMeterRound(sMeterNo, Convert.ToInt16(dr("PParasType").ToString()))) & " " &
                                          MainForm.rm.GetString("Pulse") & "：" & dr("PValue3")
-                    Case 2 '--- Thermomether ---------------------------
+                    Case ParasType.IRT '--- Thermomether ---------------------------
                         sMeasuredValue = PublicFunction.ThermoValueTransfer(Convert.ToSingle(dr("PValue1")), PublicFunction.getMeterRound(sMeterNo, Convert.ToInt16(dr("PParasType").ToString()))).ToString
-                    Case 3 '--- Uric Acid ----------------------------
+                    Case ParasType.BG2in1 '--- Uric Acid ----------------------------
                         sMeasuredValue = PublicFunction.getParasTypeName(Convert.ToInt16(dr("PParasType")), Convert.ToInt16(dr("PParasSubType"))) & ":"
                         Select Case Convert.ToInt16(dr("PMeasuredStatus").ToString())
                             Case 1
