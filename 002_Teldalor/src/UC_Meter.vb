@@ -245,7 +245,7 @@ Public Class UC_Meter
 
     End Sub
 
-    Private Sub LoadLocalComPoer(i As Integer)
+    Private Sub LoadLocalComPoer(iComPort As Integer)
         cb_comport.DataSource = Nothing
         cb_comport.Items.Clear()
 
@@ -259,14 +259,14 @@ Public Class UC_Meter
         For Each port As String In ports
             ' Only the digits of the port name are kept, so "COM3" gives "3". Values are strings,
             ' so "10" sorts before "2".
-            Dim re As String = System.Text.RegularExpressions.Regex.Replace(port, "[^0-9]", "")
-            If re = i.ToString Then
-                ComPort = i
+            Dim sPortNo As String = System.Text.RegularExpressions.Regex.Replace(port, "[^0-9]", "")
+            If sPortNo = iComPort.ToString Then
+                ComPort = iComPort
             End If
 
             Dim Rr As DataRow = dt.NewRow
-            Rr("Display") = "COM" + re
-            Rr("Value") = re
+            Rr("Display") = "COM" + sPortNo
+            Rr("Value") = sPortNo
             dt.Rows.Add(Rr)
         Next
 
@@ -285,7 +285,7 @@ Public Class UC_Meter
         cb_comport.DisplayMember = "Display"
         cb_comport.ValueMember = "Value"
 
-        ' ComPort stays 0 unless a port matches i. In that case the first row is selected.
+        ' ComPort stays 0 unless a port matches iComPort. In that case the first row is selected.
         If ComPort <> 0 Then
             cb_comport.SelectedValue = ComPort.ToString
         Else
