@@ -72,13 +72,13 @@ Public Class UC_Meter
 
     End Sub
 
-    Private Sub showUserNo(p As Boolean)
+    Private Sub showUserNo(bShow As Boolean)
 
-        l_UserNo.Visible = p
-        cb_UserNo.Visible = p
-        cb_UserNo.Enabled = p
+        l_UserNo.Visible = bShow
+        cb_UserNo.Visible = bShow
+        cb_UserNo.Enabled = bShow
 
-        If Not p Then
+        If Not bShow Then
             cb_Conway.Location = New Point(CB_Meter.Location.X, CB_Meter.Location.Y + 33)
             cb_comport.Location = New Point(cb_Conway.Location.X, cb_Conway.Location.Y + 33)
             lb_BLE_MAC.Location = New Point(cb_comport.Location.X, cb_comport.Location.Y + 30)
@@ -356,7 +356,7 @@ Public Class UC_Meter
         End If
     End Sub
 
-    Private Sub showComPort(p As Boolean, MAC As String)
+    Private Sub showComPort(bShow As Boolean, MAC As String)
 
         ' The no-device marker is shown as an empty label, and the port selector is hidden.
         If MAC = "000000000000" Then
@@ -364,14 +364,14 @@ Public Class UC_Meter
         End If
 
         lb_BLE_MAC.Text = MAC
-        lb_BLE_MAC.Visible = p
+        lb_BLE_MAC.Visible = bShow
 
         If MAC = String.Empty Then
             lb_comport.Visible = False
             cb_comport.Visible = False
         Else
-            lb_comport.Visible = p
-            cb_comport.Visible = p
+            lb_comport.Visible = bShow
+            cb_comport.Visible = bShow
         End If
 
     End Sub
