@@ -5,7 +5,7 @@ Public Class UC_Meter
     Dim bShowUserNo As Boolean
     Dim DT_MeterInfo As DataTable
 
-    Friend Delegate Sub returnEvent(tmp As String, bMultiUser As Boolean, Meter_AutoNo As String)
+    Friend Delegate Sub returnEvent(MeterID As String, bMultiUser As Boolean, Meter_AutoNo As String)
     Friend Delegate Sub returnEvent2(bIsCable As Boolean, iCOM As Integer)
     Friend Delegate Sub returnEvent_BLE(bIsCable As Boolean, MAC As String)
 
