@@ -109,23 +109,23 @@ Public Class UC_Meter
 
         DT_MeterInfo = PublicFunction.getMeterInfo_ALL()
         Dim MeterIndex As Integer = 0
-        Dim iNowBPIndex As Integer = 0
+        Dim iRowIndex As Integer = 0
         ' This array runs parallel to the CB_Meter items: item i has AutoNo aryMeterNo(i).
         ' getParameter relies on this, so the combo must not be sorted or reordered.
         Dim aryMeterNo(DT_MeterInfo.Rows.Count - 1) As String
 
         For Each row As DataRow In DT_MeterInfo.Rows
-            aryMeterNo(iNowBPIndex) = row.Item("AutoNo").ToString
+            aryMeterNo(iRowIndex) = row.Item("AutoNo").ToString
 
             CB_Meter.Items.Add(row.Item("MeterName").ToString)
 
             ' If no row matches the saved MeterNo, MeterIndex stays 0 and the first meter is
             ' selected.
             If row.Item("AutoNo").ToString.Equals(PublicFunction.dr_Now_UserProfile("MeterNo").ToString) Then
-                MeterIndex = iNowBPIndex
+                MeterIndex = iRowIndex
             End If
 
-            iNowBPIndex += 1
+            iRowIndex += 1
         Next
 
         CB_Meter.Tag = aryMeterNo
