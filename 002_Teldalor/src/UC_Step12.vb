@@ -133,10 +133,10 @@ Public Class UC_Step12
     End Structure
 
     Friend Function getConnectInfo() As SelectMeterConnectInfo
-        Dim s As SelectMeterConnectInfo
-        s.sMeter_AutoNo = Meter_AutoNo
-        s.sMeterID = MeterID
-        s.bisCable = bisCable
+        Dim Minfo As SelectMeterConnectInfo
+        Minfo.sMeter_AutoNo = Meter_AutoNo
+        Minfo.sMeterID = MeterID
+        Minfo.bisCable = bisCable
 
         ' Before any connect callback bisCable is False, so this shows the BLE text.
         If bisCable Then
@@ -145,13 +145,13 @@ Public Class UC_Step12
             Me.Lab_Step1.Text = MainForm.rm.GetString("DownLoad_Step1_Text_BLE")
         End If
 
-        s.BLE_MAC = sMeter_MAC
-        s.iCOM_Port = iCOM_Port
-        s.bMultiUser = MultiUser
+        Minfo.BLE_MAC = sMeter_MAC
+        Minfo.iCOM_Port = iCOM_Port
+        Minfo.bMultiUser = MultiUser
         ' This throws if SUserNo does not hold an integer in Int32 range.
-        s.iMeterUserNo = Convert.ToInt32(My.Settings.SUserNo.ToString)
+        Minfo.iMeterUserNo = Convert.ToInt32(My.Settings.SUserNo.ToString)
 
-        Return s
+        Return Minfo
     End Function
 
 #Region "Return the command forward ANDBACK"
