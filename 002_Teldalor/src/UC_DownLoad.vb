@@ -157,20 +157,20 @@ Public Class UC_DownLoad
 
     Private Function downloadfromMeter(ByVal DataNum As Integer, ByVal isCable As Boolean) As Boolean
         '-- Step 3: Download Data from BLE meter ------------------------
-        Dim Dret As Boolean = False
+        Dim bResult As Boolean = False
         Dim DT As DataTable = Nothing
         ' Multi-user meters download the user slot saved in settings. Single-user meters always
         ' use slot 1.
         If bMultiUser Then
-            Dret = MainForm.PCL_Connect.DownLoad(My.Settings.SUserNo, DataNum, DT, isCable, sMeterID)
+            bResult = MainForm.PCL_Connect.DownLoad(My.Settings.SUserNo, DataNum, DT, isCable, sMeterID)
         Else
-            Dret = MainForm.PCL_Connect.DownLoad(1, DataNum, DT, isCable, sMeterID)
+            bResult = MainForm.PCL_Connect.DownLoad(1, DataNum, DT, isCable, sMeterID)
         End If
 
         ' The grid is filled and rows are saved only when the download reports success.
-        If Dret = True Then download_step3.ShowData(DT)
+        If bResult = True Then download_step3.ShowData(DT)
 
-        Return Dret
+        Return bResult
     End Function
 
     Private Function TestConnectMeter(ByVal bIsCable As Boolean) As Boolean
