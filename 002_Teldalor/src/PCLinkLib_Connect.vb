@@ -4,7 +4,6 @@ Imports TeldaLor.PcLink
 Imports TeldaLor.PcLink.Connection
 Imports TeldaLor.PcLink.Meter
 Imports TeldaLor.PcLink.Meter.Record
-Imports TeldaLor.PcLink.Setting
 Imports System.Text.RegularExpressions
 Imports System.IO.Ports
 
@@ -62,9 +61,7 @@ Partial Public Class PCLinkLib_Connect
     Friend Function Connect2Meter(ByVal sMAC As String, ByVal Meter_ID As String, ByVal IsCable As Boolean) As Boolean
         iComPort = 0
         bIsCable = IsCable
-        Dim bConRes As Boolean = ConnectMeter(sMAC, Meter_ID)
-
-        Return bConRes
+        Return ConnectMeter(sMAC, Meter_ID)
     End Function
 
     Private Function ConnectMeter(ByVal sMAC As String, ByVal Meter_ID As String) As Boolean
@@ -712,11 +709,11 @@ Partial Public Class PCLinkLib_Connect
                 ' The byte is cast to the enum by numeric value, with no check that it names a
                 ' defined user.
                 Dim userNumb As BLE_PcLink.Meter.Record.MeterUserNo = CType(UserNo, BLE_PcLink.Meter.Record.MeterUserNo)
-                Dim infomer As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
+                Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo = myMeter.GetMeterInfo()
                 ' A "3261" meter with submodel "E" has both users cleared, whatever UserNo says.
                 ' The full ProjectNo is compared here, not the four-character slice used while
                 ' connecting.
-                If infomer.ProjectNo = "3261" AndAlso infomer.SubModel.ToUpper = "E" Then
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper = "E" Then
                     myMeter.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User1)
                     myMeter.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
@@ -724,8 +721,8 @@ Partial Public Class PCLinkLib_Connect
                 End If
             Else
                 Dim userNumb As BLE_PcLink.Meter.Record.MeterUserNo = CType(UserNo, BLE_PcLink.Meter.Record.MeterUserNo)
-                Dim infomer As BLE_PcLink.Meter.Record.MeterInfo = myMeter_BLE.GetMeterInfo()
-                If infomer.ProjectNo = "3261" AndAlso infomer.SubModel.ToUpper() = "E" Then
+                Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo = myMeter_BLE.GetMeterInfo()
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper() = "E" Then
                     myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User1)
                     myMeter_BLE.ClearAllRecords(BLE_PcLink.Meter.Record.MeterUserNo.User2)
                 Else
@@ -837,23 +834,23 @@ Partial Public Class PCLinkLib_Connect
         Try
 
 
-            Dim infomation As Object
+            Dim MeterInfo As BLE_PcLink.Meter.Record.MeterInfo
             If bIsCable Then
-                infomation = myMeter.GetMeterInfo()
+                MeterInfo = myMeter.GetMeterInfo()
             Else
-                infomation = myMeter_BLE.GetMeterInfo()
+                MeterInfo = myMeter_BLE.GetMeterInfo()
             End If
 
             Dim dataCountA As Integer = 0
             Dim dataCountB As Integer = 0
             Dim dataCount As Integer = 0
             If bIsCable Then
-                If CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).ProjectNo = "3261" AndAlso CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).SubModel.ToUpper = "E" Then
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
             Else
-                If CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).ProjectNo = "3261" AndAlso CType(infomation, BLE_PcLink.Meter.Record.MeterInfo).SubModel.ToUpper = "E" Then
+                If MeterInfo.ProjectNo = "3261" AndAlso MeterInfo.SubModel.ToUpper = "E" Then
                     bIsFor4241E = True
                 End If
 
@@ -897,7 +894,7 @@ Partial Public Class PCLinkLib_Connect
                 ' other UI events, such as clicks, run in the middle of the download.
                 Application.DoEvents()
 
-                Dim cou As Integer = 0
+                Dim iReadCount As Integer = 0
                 ' i, 1 then 2, is passed directly as the user argument of GetRecord.
                 For i = 1 To 2
                     If i = 2 Then
@@ -909,7 +906,7 @@ Partial Public Class PCLinkLib_Connect
                     source_start = 0
                     While source_start < dataCountA
                         Application.DoEvents()
-                        cou += 1
+                        iReadCount += 1
                         Dim NewR As DataRow = RecvDT.NewRow()
                         NewR("UserNo") = 0
                         NewR("SMPType") = 0
@@ -923,19 +920,19 @@ Partial Public Class PCLinkLib_Connect
                         ' below only fills rows still at 3.
                         NewR("SMeasuredStatus") = 3
 
-                        Dim recordList As Object
+                        Dim record As Object
                         If bIsCable Then
-                            recordList = myMeter.GetRecord(source_start, i)
+                            record = myMeter.GetRecord(source_start, i)
                         Else
-                            recordList = myMeter_BLE.GetRecord(source_start, i)
+                            record = myMeter_BLE.GetRecord(source_start, i)
                         End If
-                        If Not recordList Is Nothing Then
+                        If Not record Is Nothing Then
 
                             ' BloodGlucose2in1 must be tested before BloodGlucose, because
                             ' Contains("BloodGlucose") is also true for the 2in1 type name and
                             ' would send it down the wrong branch.
-                            If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                            If record.GetType().ToString().Contains("BloodGlucose2in1") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -946,8 +943,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -958,8 +955,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodPressure") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -969,8 +966,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = ddd.Diastolic.ToString
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
+                            ElseIf record.GetType().ToString().Contains("Temperature") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1075,13 +1072,13 @@ Partial Public Class PCLinkLib_Connect
 
 
                     If bIsCable Then
-                        Dim recordList As BLE_PcLink.Meter.Record.AbstractRecord
-                        recordList = myMeter.GetRecord(source_start, userNo)
+                        Dim record As BLE_PcLink.Meter.Record.AbstractRecord
+                        record = myMeter.GetRecord(source_start, userNo)
                         Application.DoEvents()
-                        If Not recordList Is Nothing Then
+                        If Not record Is Nothing Then
 
-                            If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                            If record.GetType().ToString().Contains("BloodGlucose2in1") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1092,8 +1089,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1104,8 +1101,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodPressure") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1115,8 +1112,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = ddd.Diastolic.ToString
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
+                            ElseIf record.GetType().ToString().Contains("Temperature") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1167,12 +1164,12 @@ Partial Public Class PCLinkLib_Connect
                         End If
                     Else
 
-                        Dim recordList As BLE_PcLink.Meter.Record.AbstractRecord
-                        recordList = myMeter_BLE.GetRecord(source_start, userNo)
-                        If Not recordList Is Nothing Then
+                        Dim record As BLE_PcLink.Meter.Record.AbstractRecord
+                        record = myMeter_BLE.GetRecord(source_start, userNo)
+                        If Not record Is Nothing Then
 
-                            If recordList.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = recordList
+                            If record.GetType().ToString().Contains("BloodGlucose2in1") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1183,8 +1180,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1195,8 +1192,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = recordList
+                            ElseIf record.GetType().ToString().Contains("BloodPressure") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
@@ -1206,8 +1203,8 @@ Partial Public Class PCLinkLib_Connect
                                 NewR("PValue2") = ddd.Diastolic.ToString
                                 NewR("PValue3") = ddd.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
-                            ElseIf recordList.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = recordList
+                            ElseIf record.GetType().ToString().Contains("Temperature") Then
+                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
                                 CurDT = ddd.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)

@@ -43,17 +43,17 @@ Public Class UC_Download_Step3
 
     '-- Check how many data that the user want to download------------------------
     Friend Function DownloadCount() As Integer
-        Dim num As Integer = 0
+        Dim iCount As Integer = 0
         If Me.CBox1.Text = MainForm.rm.GetString("RAll") Then
             ' "All" is sent as a request for 2000 readings.
-            num = 2000
+            iCount = 2000
         ElseIf Me.CBox1.Text.Trim <> "" Then
             ' The designer limits typed text to 3 characters, so the value fits in Int16. Text
             ' that is not a number leaves 0, like empty text, which the caller treats as no
             ' selection.
-            Int32.TryParse(Me.CBox1.Text, num)
+            Int32.TryParse(Me.CBox1.Text, iCount)
         End If
-        Return num
+        Return iCount
     End Function
 
     '--- Show and save the data got from meter ---------------------------------------------------------
@@ -98,23 +98,23 @@ Public Class UC_Download_Step3
             DGView1.ColumnHeadersDefaultCellStyle.BackColor = System.Drawing.Color.FromArgb(0, 60, 166)
             DGView1.ColumnHeadersDefaultCellStyle.ForeColor = Color.White
 
-            Dim num As Integer = 0
+            Dim iRowNo As Integer = 0
             For Each dr As DataRow In DT.Rows
-                Dim tmpDate As Date = Date.Now
+                Dim dtNow As Date = Date.Now
                 ' Save timestamp in yyyy/MM/dd HH:mm:ss form, zero-padded, so 9:05:03 becomes
                 ' 09:05:03. It is taken anew for each row.
-                Dim sTDate As String = tmpDate.Year & "/" & tmpDate.Month.ToString("00") & "/" & tmpDate.Day.ToString("00") & " " & tmpDate.Hour.ToString("00") & ":" & tmpDate.Minute.ToString("00") & ":" & tmpDate.Second.ToString("00")
+                Dim sTDate As String = dtNow.Year & "/" & dtNow.Month.ToString("00") & "/" & dtNow.Day.ToString("00") & " " & dtNow.Hour.ToString("00") & ":" & dtNow.Minute.ToString("00") & ":" & dtNow.Second.ToString("00")
 
                 Dim Rno As String
                 Dim sDDate As String = PublicFunction.DateFormat(dr("MDate").ToString(), MainForm.sDateFormat)
                 Dim sTTime As String = PublicFunction.TimeFormat(dr("MTime").ToString(), MainForm.sTimeFormat)
                 Dim sMeasuredValue As String = ""
-                Dim MP_meaTime As String = ""
+                Dim sSecondValue As String = ""
                 Dim StateStr As String = ""
                 ' Values are converted through strings, so a non-numeric type throws. Types other
                 ' than 0 to 3 leave the value empty, so the row is saved but not listed.
                 Select Case Convert.ToInt16(dr("PParasType").ToString()) '類別:血壓/血糖/體溫
-                    Case 0 '--- Glucose ------------------------------
+                    Case ParasType.BG '--- Glucose ------------------------------
                         sMeasuredValue = PublicFunction.getParasTypeName(Convert.ToInt16(dr("PParasType")), Convert.ToInt16(dr("PParasSubType"))) & ":"
                         ' Status 1 and 2 show the meter's Lo and Hi text instead of a number. Any
                         ' other unknown status blanks the whole value, which hides the row.
@@ -129,33 +129,33 @@ Public Class UC_Download_Step3
                                 sMeasuredValue = ""
                         End Select
 
-                        MP_meaTime = ""
+                        sSecondValue = ""
 
                         ' The same status rule applies to the second value, which only fills the
                         ' hidden column.
                         Select Case Convert.ToInt16(dr("SMeasuredStatus").ToString()) '後測類型
                             Case 1
-                                MP_meaTime += MainForm.rm.GetString("Meter_display_low")
+                                sSecondValue += MainForm.rm.GetString("Meter_display_low")
                             Case 2
-                                MP_meaTime += MainForm.rm.GetString("Meter_display_Hi")
+                                sSecondValue += MainForm.rm.GetString("Meter_display_Hi")
                             Case 0
-                                MP_meaTime += PublicFunction.MP_Value(sMeterNo, dr("SMPType").ToString(), dr("SValue1"), Convert.ToInt16(dr("PParasType").ToString()))
+                                sSecondValue += PublicFunction.MP_Value(sMeterNo, dr("SMPType").ToString(), dr("SValue1"), Convert.ToInt16(dr("PParasType").ToString()))
                             Case Else
-                                MP_meaTime = ""
+                                sSecondValue = ""
                         End Select
 
                         '儲存時依據所選(前中後測)時段儲存於 目前SQL定義為P:PM:S所對應之編號
                         dr("PAPSlot") = PublicFunction.findTimeSlot(dr("MTime").ToString()).ToString()
 
-                    Case 1 '--- Blood Pressure -----------------------
+                    Case ParasType.BP '--- Blood Pressure -----------------------
                         ' Systolic and diastolic are rounded per meter model. Pulse is shown as
                         ' received.
                         sMeasuredValue = MainForm.rm.GetString("DataGridView_Sys") & "：" & PublicFunction.BPValueTransfer(Convert.ToSingle(dr("PValue1")), PublicFunction.getMeterRound(sMeterNo, Convert.ToInt16(dr("PParasType").ToString()))) & " " &
                                          MainForm.rm.GetString("DataGridView_Dia") & "：" & PublicFunction.BPValueTransfer(Convert.ToSingle(dr("PValue2")), PublicFunction.getMeterRound(sMeterNo, Convert.ToInt16(dr("PParasType").ToString()))) & " " &
                                          MainForm.rm.GetString("Pulse") & "：" & dr("PValue3")
-                    Case 2 '--- Thermomether ---------------------------
+                    Case ParasType.IRT '--- Thermomether ---------------------------
                         sMeasuredValue = PublicFunction.ThermoValueTransfer(Convert.ToSingle(dr("PValue1")), PublicFunction.getMeterRound(sMeterNo, Convert.ToInt16(dr("PParasType").ToString()))).ToString
-                    Case 3 '--- Uric Acid ----------------------------
+                    Case ParasType.BG2in1 '--- Uric Acid ----------------------------
                         sMeasuredValue = PublicFunction.getParasTypeName(Convert.ToInt16(dr("PParasType")), Convert.ToInt16(dr("PParasSubType"))) & ":"
                         Select Case Convert.ToInt16(dr("PMeasuredStatus").ToString())
                             Case 1
@@ -184,10 +184,10 @@ Public Class UC_Download_Step3
                 ' above; they are only left out of the grid. The row number still advances for a
                 ' blank value, so the numbering can skip.
                 If Convert.ToInt32(dr("PMeterSlotType").ToString()) <> 3 Then
-                    num += 1
-                    Rno = num.ToString()
+                    iRowNo += 1
+                    Rno = iRowNo.ToString()
                     If sMeasuredValue <> "" Then
-                        DGView1.Rows.Add(Rno, sDDate, sTTime, sMeasuredValue, MP_meaTime, StateStr)
+                        DGView1.Rows.Add(Rno, sDDate, sTTime, sMeasuredValue, sSecondValue, StateStr)
                         DGView1.Rows(DGView1.Rows.Count - 1).Resizable = DataGridViewTriState.False
                     End If
                 End If

@@ -5,7 +5,7 @@ Public Class UC_Meter
     Dim bShowUserNo As Boolean
     Dim DT_MeterInfo As DataTable
 
-    Friend Delegate Sub returnEvent(tmp As String, bMultiUser As Boolean, Meter_AutoNo As String)
+    Friend Delegate Sub returnEvent(MeterID As String, bMultiUser As Boolean, Meter_AutoNo As String)
     Friend Delegate Sub returnEvent2(bIsCable As Boolean, iCOM As Integer)
     Friend Delegate Sub returnEvent_BLE(bIsCable As Boolean, MAC As String)
 
@@ -72,13 +72,13 @@ Public Class UC_Meter
 
     End Sub
 
-    Private Sub showUserNo(p As Boolean)
+    Private Sub showUserNo(bShow As Boolean)
 
-        l_UserNo.Visible = p
-        cb_UserNo.Visible = p
-        cb_UserNo.Enabled = p
+        l_UserNo.Visible = bShow
+        cb_UserNo.Visible = bShow
+        cb_UserNo.Enabled = bShow
 
-        If Not p Then
+        If Not bShow Then
             cb_Conway.Location = New Point(CB_Meter.Location.X, CB_Meter.Location.Y + 33)
             cb_comport.Location = New Point(cb_Conway.Location.X, cb_Conway.Location.Y + 33)
             lb_BLE_MAC.Location = New Point(cb_comport.Location.X, cb_comport.Location.Y + 30)
@@ -109,23 +109,23 @@ Public Class UC_Meter
 
         DT_MeterInfo = PublicFunction.getMeterInfo_ALL()
         Dim MeterIndex As Integer = 0
-        Dim iNowBPIndex As Integer = 0
+        Dim iRowIndex As Integer = 0
         ' This array runs parallel to the CB_Meter items: item i has AutoNo aryMeterNo(i).
         ' getParameter relies on this, so the combo must not be sorted or reordered.
         Dim aryMeterNo(DT_MeterInfo.Rows.Count - 1) As String
 
         For Each row As DataRow In DT_MeterInfo.Rows
-            aryMeterNo(iNowBPIndex) = row.Item("AutoNo").ToString
+            aryMeterNo(iRowIndex) = row.Item("AutoNo").ToString
 
             CB_Meter.Items.Add(row.Item("MeterName").ToString)
 
             ' If no row matches the saved MeterNo, MeterIndex stays 0 and the first meter is
             ' selected.
             If row.Item("AutoNo").ToString.Equals(PublicFunction.dr_Now_UserProfile("MeterNo").ToString) Then
-                MeterIndex = iNowBPIndex
+                MeterIndex = iRowIndex
             End If
 
-            iNowBPIndex += 1
+            iRowIndex += 1
         Next
 
         CB_Meter.Tag = aryMeterNo
@@ -245,7 +245,7 @@ Public Class UC_Meter
 
     End Sub
 
-    Private Sub LoadLocalComPoer(i As Integer)
+    Private Sub LoadLocalComPoer(iComPort As Integer)
         cb_comport.DataSource = Nothing
         cb_comport.Items.Clear()
 
@@ -259,14 +259,14 @@ Public Class UC_Meter
         For Each port As String In ports
             ' Only the digits of the port name are kept, so "COM3" gives "3". Values are strings,
             ' so "10" sorts before "2".
-            Dim re As String = System.Text.RegularExpressions.Regex.Replace(port, "[^0-9]", "")
-            If re = i.ToString Then
-                ComPort = i
+            Dim sPortNo As String = System.Text.RegularExpressions.Regex.Replace(port, "[^0-9]", "")
+            If sPortNo = iComPort.ToString Then
+                ComPort = iComPort
             End If
 
             Dim Rr As DataRow = dt.NewRow
-            Rr("Display") = "COM" + re
-            Rr("Value") = re
+            Rr("Display") = "COM" + sPortNo
+            Rr("Value") = sPortNo
             dt.Rows.Add(Rr)
         Next
 
@@ -285,7 +285,7 @@ Public Class UC_Meter
         cb_comport.DisplayMember = "Display"
         cb_comport.ValueMember = "Value"
 
-        ' ComPort stays 0 unless a port matches i. In that case the first row is selected.
+        ' ComPort stays 0 unless a port matches iComPort. In that case the first row is selected.
         If ComPort <> 0 Then
             cb_comport.SelectedValue = ComPort.ToString
         Else
@@ -356,7 +356,7 @@ Public Class UC_Meter
         End If
     End Sub
 
-    Private Sub showComPort(p As Boolean, MAC As String)
+    Private Sub showComPort(bShow As Boolean, MAC As String)
 
         ' The no-device marker is shown as an empty label, and the port selector is hidden.
         If MAC = "000000000000" Then
@@ -364,14 +364,14 @@ Public Class UC_Meter
         End If
 
         lb_BLE_MAC.Text = MAC
-        lb_BLE_MAC.Visible = p
+        lb_BLE_MAC.Visible = bShow
 
         If MAC = String.Empty Then
             lb_comport.Visible = False
             cb_comport.Visible = False
         Else
-            lb_comport.Visible = p
-            cb_comport.Visible = p
+            lb_comport.Visible = bShow
+            cb_comport.Visible = bShow
         End If
 
     End Sub
