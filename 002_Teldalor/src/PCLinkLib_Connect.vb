@@ -932,51 +932,51 @@ Partial Public Class PCLinkLib_Connect
                             ' Contains("BloodGlucose") is also true for the 2in1 type name and
                             ' would send it down the wrong branch.
                             If record.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bgRecord As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
+                                CurDT = bgRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 3
-                                NewR("PParasSubType") = CInt(ddd.BloodPara2).ToString
-                                NewR("PMeasuredStatus") = CInt(ddd.MeasuredStatus)
-                                NewR("PValue1") = ddd.Glucose.ToString
+                                NewR("PParasSubType") = CInt(bgRecord.BloodPara2).ToString
+                                NewR("PMeasuredStatus") = CInt(bgRecord.MeasuredStatus)
+                                NewR("PValue1") = bgRecord.Glucose.ToString
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
-                                NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
+                                NewR("PMeterSlotType") = CInt(bgRecord.BloodPara1).ToString 'Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bgRecord As BLE_PcLink.Meter.Record.BloodGlucose = record
+                                CurDT = bgRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 0
-                                NewR("PParasSubType") = CInt(ddd.BloodPara2).ToString
-                                NewR("PMeasuredStatus") = CInt(ddd.MeasuredStatus)
-                                NewR("PValue1") = ddd.Value.ToString
+                                NewR("PParasSubType") = CInt(bgRecord.BloodPara2).ToString
+                                NewR("PMeasuredStatus") = CInt(bgRecord.MeasuredStatus)
+                                NewR("PValue1") = bgRecord.Value.ToString
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
-                                NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
+                                NewR("PMeterSlotType") = CInt(bgRecord.BloodPara1).ToString ' Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bpRecord As BLE_PcLink.Meter.Record.BloodPressure = record
+                                CurDT = bpRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 1
                                 NewR("PParasSubType") = "0"
-                                NewR("PValue1") = ddd.Systolic.ToString
-                                NewR("PValue2") = ddd.Diastolic.ToString
-                                NewR("PValue3") = ddd.Pulse.ToString
+                                NewR("PValue1") = bpRecord.Systolic.ToString
+                                NewR("PValue2") = bpRecord.Diastolic.ToString
+                                NewR("PValue3") = bpRecord.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim thermoRecord As BLE_PcLink.Meter.Record.Temperature = record
+                                CurDT = thermoRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 2
-                                NewR("PParasSubType") = CInt(ddd.ObjectType).ToString
+                                NewR("PParasSubType") = CInt(thermoRecord.ObjectType).ToString
                                 ' Temperatures are stored as tenths rounded to an integer, so 36.6
                                 ' becomes "366".
-                                NewR("PValue1") = Convert.ToInt32(ddd.ObjectTemperature * 10).ToString
-                                NewR("PValue2") = Convert.ToInt32(ddd.AmbientTemperature * 10).ToString
+                                NewR("PValue1") = Convert.ToInt32(thermoRecord.ObjectTemperature * 10).ToString
+                                NewR("PValue2") = Convert.ToInt32(thermoRecord.AmbientTemperature * 10).ToString
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             Else
@@ -1078,50 +1078,50 @@ Partial Public Class PCLinkLib_Connect
                         If Not record Is Nothing Then
 
                             If record.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bgRecord As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
+                                CurDT = bgRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 3
-                                NewR("PParasSubType") = CInt(ddd.BloodPara2).ToString
-                                NewR("PMeasuredStatus") = CInt(ddd.MeasuredStatus)
-                                NewR("PValue1") = ddd.Glucose.ToString
+                                NewR("PParasSubType") = CInt(bgRecord.BloodPara2).ToString
+                                NewR("PMeasuredStatus") = CInt(bgRecord.MeasuredStatus)
+                                NewR("PValue1") = bgRecord.Glucose.ToString
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
-                                NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
+                                NewR("PMeterSlotType") = CInt(bgRecord.BloodPara1).ToString 'Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bgRecord As BLE_PcLink.Meter.Record.BloodGlucose = record
+                                CurDT = bgRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 0
-                                NewR("PParasSubType") = CInt(ddd.BloodPara2).ToString
-                                NewR("PMeasuredStatus") = CInt(ddd.MeasuredStatus)
-                                NewR("PValue1") = ddd.Value.ToString
+                                NewR("PParasSubType") = CInt(bgRecord.BloodPara2).ToString
+                                NewR("PMeasuredStatus") = CInt(bgRecord.MeasuredStatus)
+                                NewR("PValue1") = bgRecord.Value.ToString
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
-                                NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
+                                NewR("PMeterSlotType") = CInt(bgRecord.BloodPara1).ToString ' Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bpRecord As BLE_PcLink.Meter.Record.BloodPressure = record
+                                CurDT = bpRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 1
                                 NewR("PParasSubType") = "0"
-                                NewR("PValue1") = ddd.Systolic.ToString
-                                NewR("PValue2") = ddd.Diastolic.ToString
-                                NewR("PValue3") = ddd.Pulse.ToString
+                                NewR("PValue1") = bpRecord.Systolic.ToString
+                                NewR("PValue2") = bpRecord.Diastolic.ToString
+                                NewR("PValue3") = bpRecord.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim thermoRecord As BLE_PcLink.Meter.Record.Temperature = record
+                                CurDT = thermoRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 2
-                                NewR("PParasSubType") = CInt(ddd.ObjectType).ToString
+                                NewR("PParasSubType") = CInt(thermoRecord.ObjectType).ToString
                                 NewR("PMeasuredStatus") = 0
-                                NewR("PValue1") = Convert.ToInt32(ddd.ObjectTemperature * 10).ToString
-                                NewR("PValue2") = Convert.ToInt32(ddd.AmbientTemperature * 10).ToString
+                                NewR("PValue1") = Convert.ToInt32(thermoRecord.ObjectTemperature * 10).ToString
+                                NewR("PValue2") = Convert.ToInt32(thermoRecord.AmbientTemperature * 10).ToString
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             Else
@@ -1169,50 +1169,50 @@ Partial Public Class PCLinkLib_Connect
                         If Not record Is Nothing Then
 
                             If record.GetType().ToString().Contains("BloodGlucose2in1") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bgRecord As BLE_PcLink.Meter.Record.BloodGlucose2in1 = record
+                                CurDT = bgRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 3
-                                NewR("PParasSubType") = CInt(ddd.BloodPara2).ToString
-                                NewR("PMeasuredStatus") = CInt(ddd.MeasuredStatus)
-                                NewR("PValue1") = ddd.Glucose.ToString
+                                NewR("PParasSubType") = CInt(bgRecord.BloodPara2).ToString
+                                NewR("PMeasuredStatus") = CInt(bgRecord.MeasuredStatus)
+                                NewR("PValue1") = bgRecord.Glucose.ToString
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
-                                NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString 'Parameter slot bp AP
+                                NewR("PMeterSlotType") = CInt(bgRecord.BloodPara1).ToString 'Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("BloodGlucose") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodGlucose = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bgRecord As BLE_PcLink.Meter.Record.BloodGlucose = record
+                                CurDT = bgRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 0
-                                NewR("PParasSubType") = CInt(ddd.BloodPara2).ToString
-                                NewR("PMeasuredStatus") = CInt(ddd.MeasuredStatus)
-                                NewR("PValue1") = ddd.Value.ToString
+                                NewR("PParasSubType") = CInt(bgRecord.BloodPara2).ToString
+                                NewR("PMeasuredStatus") = CInt(bgRecord.MeasuredStatus)
+                                NewR("PValue1") = bgRecord.Value.ToString
                                 NewR("PValue2") = "0"
                                 NewR("PValue3") = "0"
-                                NewR("PMeterSlotType") = CInt(ddd.BloodPara1).ToString ' Parameter slot bp AP
+                                NewR("PMeterSlotType") = CInt(bgRecord.BloodPara1).ToString ' Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("BloodPressure") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.BloodPressure = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim bpRecord As BLE_PcLink.Meter.Record.BloodPressure = record
+                                CurDT = bpRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 1
                                 NewR("PParasSubType") = "0"
-                                NewR("PValue1") = ddd.Systolic.ToString
-                                NewR("PValue2") = ddd.Diastolic.ToString
-                                NewR("PValue3") = ddd.Pulse.ToString
+                                NewR("PValue1") = bpRecord.Systolic.ToString
+                                NewR("PValue2") = bpRecord.Diastolic.ToString
+                                NewR("PValue3") = bpRecord.Pulse.ToString
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             ElseIf record.GetType().ToString().Contains("Temperature") Then
-                                Dim ddd As BLE_PcLink.Meter.Record.Temperature = record
-                                CurDT = ddd.MeasureDateTime
+                                Dim thermoRecord As BLE_PcLink.Meter.Record.Temperature = record
+                                CurDT = thermoRecord.MeasureDateTime
                                 NewR("MDate") = DateTime2String_Date(CurDT)
                                 NewR("MTime") = DateTime2String_Time(CurDT)
                                 NewR("PParasType") = 2
-                                NewR("PParasSubType") = CInt(ddd.ObjectType).ToString
+                                NewR("PParasSubType") = CInt(thermoRecord.ObjectType).ToString
                                 NewR("PMeasuredStatus") = 0
-                                NewR("PValue1") = Convert.ToInt32(ddd.ObjectTemperature * 10).ToString
-                                NewR("PValue2") = Convert.ToInt32(ddd.AmbientTemperature * 10).ToString
+                                NewR("PValue1") = Convert.ToInt32(thermoRecord.ObjectTemperature * 10).ToString
+                                NewR("PValue2") = Convert.ToInt32(thermoRecord.AmbientTemperature * 10).ToString
                                 NewR("PValue3") = "0"
                                 NewR("PMeterSlotType") = "0" ' Parameter slot bp AP
                             Else
