@@ -19,7 +19,7 @@ namespace TeldaLor.BLE_PcLink.Meter
         protected AbstractConnection connection;
         private static readonly ILog log = LogManager.GetLogger(typeof(AbstractMeter));
         /// <summary>
-        /// Create a instance from MeterFactory.cs
+        /// Create a instance from MeterManager.cs
         /// </summary>
         /// <param name="connection"></param>
         public AbstractMeter(AbstractConnection connection)

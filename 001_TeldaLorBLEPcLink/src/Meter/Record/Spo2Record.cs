@@ -17,7 +17,7 @@ namespace TeldaLor.BLE_PcLink.Meter.Record
 
 
         /// <summary>
-        /// constructor that is used by ctSpo2Meter
+        /// constructor that is used by GenSPO2Meter
         /// </summary>
         /// <param name="DataBytes"></param>
         public Spo2Record(byte[] DataBytes)

@@ -15,7 +15,7 @@ namespace TeldaLor.BLE_PcLink.Meter.Record
 
 
         /// <summary>
-        /// constructor that is used by ctThermometer
+        /// constructor that is used by GenIrtMeter
         /// </summary>
         /// <param name="measureDateTime"></param>
         /// <param name="objectTemperature"></param>
